@@ -23,7 +23,11 @@ Partial Public Class FMOSCL
         cmbListFile2.AllowDrop = True
         cmbListFile3.AllowDrop = True
         cmbListFile4.AllowDrop = True
-
+        trkTime.BringToFront()
+        trkVolt.BringToFront()
+        Label1.BringToFront()
+        Label2.BringToFront()
+        lblTDiv.BringToFront()
 
         trkTime.Minimum = 0
         trkTime.Maximum = 36
