@@ -278,6 +278,7 @@ Partial Public Class FMOSCL
         Dim loop1 As Integer = 0                                    'CHA
         loop1 = 1
         i0Col = 1
+        If cmbListFile1.SelectedItem = "" Then Exit Sub
         Data.sngCH1 = rDat(cmbListFile1.SelectedItem, 0)            'read data to sngCH1
         'initialize**************************************
         objBMP = EraseCursor(objBMP, Data.PadX, Data.PadY)          'read out picturebox of waveform and assign cursor erased 
@@ -294,9 +295,10 @@ Partial Public Class FMOSCL
 
         'Setting i0pt
         dd1 = Math.Abs(Data.sngCH1(Data.imin(i0Col), loop1))  'find Zero and assign value to dd1
-        ' Finds the sample nearest zero by absolute value in column loop1 over rows imin+1 to
+        ' Finds the sample nearest zero by absolute value in column loop1 over rows imin to
         ' imax. Because the test is <=, a tie goes to the later row. Example: rows 1 to 4 holding
         ' 0.3, -0.1, 0.1, 0.2 give it0 = 3.
+        Data.it0(i0Col) = Data.imin(i0Col)
         For offset = Data.imin(i0Col) + 1 To Data.imax(i0Col)
             'find approximating zero
             If Math.Abs(Data.sngCH1(offset, loop1)) <= dd1 Then

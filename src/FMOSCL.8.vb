@@ -10,6 +10,7 @@ Partial Public Class FMOSCL
         Dim i, q As Integer
         q = 1
         i = 2
+        If cmbListFile2.SelectedItem = "" Then Exit Sub
         '******************************************************************
         sngCH2 = rDat(CStr(cmbListFile2.SelectedItem), 0) 'read data from file
 
@@ -35,6 +36,7 @@ Partial Public Class FMOSCL
         ' a tie goes to the later row. For example, with values 0.4, -0.1, 0.1, 0.3 in rows 1 to
         ' 4, row 3 is picked.
         dTp0 = Math.Abs(sngCH2(imin(i), q))
+        it0(i) = imin(i)
         For j As Integer = imin(i) + 1 To imax(i)
             If Math.Abs(sngCH2(j, q)) <= dTp0 Then
                 dTp0 = Math.Abs(sngCH2(j, q))
@@ -64,7 +66,7 @@ Partial Public Class FMOSCL
         End If
 
         '*** move the proto to the center together if the box is checked
-        If chkCH2.Checked And cmbListFile2.SelectedItem <> "" And chkXmove.Checked And optCH1.Checked Then
+        If chkCH2.Checked And cmbListFile2.SelectedItem <> "" And chkXmove.Checked And optCH2.Checked Then
             trkXMove.Minimum = imin(i)
             trkXMove.Maximum = imax(i)
             ' Value is set last because a TrackBar rejects a Value outside Minimum..Maximum. i0pt
@@ -133,6 +135,7 @@ Partial Public Class FMOSCL
         Dim i, q As Integer
         q = 1
         i = 3
+        If cmbListFile3.SelectedItem = "" Then Exit Sub
         '******************************************************************
         sngCH3 = rDat(CStr(cmbListFile3.SelectedItem), 0) 'read data from file
 
@@ -153,6 +156,7 @@ Partial Public Class FMOSCL
         Dim dInd As Integer
         Dim dTp0 As Single
         dTp0 = Math.Abs(sngCH3(imin(i), q))
+        it0(i) = imin(i)
         For j As Integer = imin(i) + 1 To imax(i)
             If Math.Abs(sngCH3(j, q)) <= dTp0 Then
                 dTp0 = Math.Abs(sngCH3(j, q))
@@ -180,7 +184,7 @@ Partial Public Class FMOSCL
         End If
 
         '*** move the proto to the center together if the box is checked
-        If chkCH3.Checked And cmbListFile3.SelectedItem <> "" And chkXmove.Checked And optCH1.Checked Then
+        If chkCH3.Checked And cmbListFile3.SelectedItem <> "" And chkXmove.Checked And optCH3.Checked Then
             trkXMove.Minimum = imin(i)
             trkXMove.Maximum = imax(i)
             trkXMove.Value = i0pt(i)
@@ -244,6 +248,7 @@ Partial Public Class FMOSCL
         Dim i, q As Integer
         q = 1
         i = 4
+        If cmbListFile4.SelectedItem = "" Then Exit Sub
         '******************************************************************
         sngCH4 = rDat(CStr(cmbListFile4.SelectedItem), 0) 'read data from file
 
@@ -264,6 +269,7 @@ Partial Public Class FMOSCL
         Dim dInd As Integer
         Dim dTp0 As Single
         dTp0 = Math.Abs(sngCH4(imin(i), q))
+        it0(i) = imin(i)
         For j As Integer = imin(i) + 1 To imax(i)
             If Math.Abs(sngCH4(j, q)) <= dTp0 Then
                 dTp0 = Math.Abs(sngCH4(j, q))
@@ -291,7 +297,7 @@ Partial Public Class FMOSCL
         End If
 
         '*** move the proto to the center together if the box is checked
-        If chkCH4.Checked And cmbListFile4.SelectedItem <> "" And chkXmove.Checked And optCH1.Checked Then
+        If chkCH4.Checked And cmbListFile4.SelectedItem <> "" And chkXmove.Checked And optCH4.Checked Then
             trkXMove.Minimum = imin(i)
             trkXMove.Maximum = imax(i)
             trkXMove.Value = i0pt(i)

@@ -272,6 +272,7 @@ Partial Public Class FMOSCL
                     'X移動対象チャンネルかつ、と
                     tmin = 0
                     tmin = Math.Abs(csngDataX(imin(TargetCh), Tch))
+                    it0(TargetCh) = imin(TargetCh)
                     For i As Integer = imin(TargetCh) + 1 To imax(TargetCh)
                         ' Because of <=, on equal magnitudes the later row wins. For example,
                         ' values -0.2, 0.1, -0.1 in rows 1 to 3 pick row 3.

@@ -466,7 +466,7 @@ Public Class fclsVread
         '連続してスクロールでデータ数を表示する
         Dim objVr As System.Drawing.Bitmap
         objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
-        objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
+        objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
         picVread.Image = objVr
     End Sub
 
@@ -516,7 +516,7 @@ Public Class fclsVread
                 FMOSCL.objTranFig = objVrBMP
             End If
 
-            objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat1(idpt(ich), 1), sdat1(idpt(ich), 2), imCnts, colc(ich - 1))
+            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat1(idpt(ich), 1), sdat1(idpt(ich), 2), imCnts, colc(ich - 1))
             picVread.Image = objVr
         End If
     End Sub
@@ -555,7 +555,7 @@ Public Class fclsVread
                 FMOSCL.objTranFig = objVrBMP
             End If
 
-            objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat2(idpt(ich), 1), sdat2(idpt(ich), 2), imCnts, colc(ich - 1))
+            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat2(idpt(ich), 1), sdat2(idpt(ich), 2), imCnts, colc(ich - 1))
             picVread.Image = objVr
         End If
     End Sub
@@ -594,7 +594,7 @@ Public Class fclsVread
                 FMOSCL.objTranFig = objVrBMP
             End If
 
-            objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat3(idpt(ich), 1), sdat3(idpt(ich), 2), imCnts, colc(ich - 1))
+            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat3(idpt(ich), 1), sdat3(idpt(ich), 2), imCnts, colc(ich - 1))
             picVread.Image = objVr
         End If
     End Sub
@@ -633,7 +633,7 @@ Public Class fclsVread
                 FMOSCL.objTranFig = objVrBMP
             End If
 
-            objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat4(idpt(ich), 1), sdat4(idpt(ich), 2), imCnts, colc(ich - 1))
+            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat4(idpt(ich), 1), sdat4(idpt(ich), 2), imCnts, colc(ich - 1))
             picVread.Image = objVr
         End If
     End Sub
@@ -710,7 +710,7 @@ Public Class fclsVread
         Dim objVr As System.Drawing.Bitmap
         objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
 
-        objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
+        objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
         picVread.Image = objVr
     End Sub
 
@@ -786,7 +786,7 @@ Public Class fclsVread
         Dim objVr As System.Drawing.Bitmap
         objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
 
-        objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
+        objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
         picVread.Image = objVr
     End Sub
 
@@ -860,7 +860,7 @@ Public Class fclsVread
         Dim objVr As System.Drawing.Bitmap
         objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
 
-        objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
+        objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
         picVread.Image = objVr
     End Sub
 
@@ -937,7 +937,7 @@ Public Class fclsVread
         Dim objVr As System.Drawing.Bitmap
         objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
 
-        objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
+        objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
         picVread.Image = objVr
     End Sub
 
@@ -1012,7 +1012,7 @@ Public Class fclsVread
         Dim objVr As System.Drawing.Bitmap
         objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
 
-        objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
+        objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
         picVread.Image = objVr
     End Sub
 
@@ -1087,7 +1087,7 @@ Public Class fclsVread
         Dim objVr As System.Drawing.Bitmap
         objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
 
-        objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
+        objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
         picVread.Image = objVr
     End Sub
 
@@ -1134,7 +1134,7 @@ Public Class fclsVread
         '連続してスクロールでデータ数を表示する
         Dim objVr As System.Drawing.Bitmap
         objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
-        objVr = WriteValue(objVr, 10, 5, 1, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
+        objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat(idpt(ich), 1), sdat(idpt(ich), 2), imCnts, colc(ich - 1))
 
         '情報の記入
         If imCnts <> 0 Then
