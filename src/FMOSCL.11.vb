@@ -72,21 +72,23 @@ Partial Public Class FMOSCL
                 sng = sngCH4
             End If
 
-            ' X move
-            If imax(chnum) - i0pt(chnum) >= NoPage Then
-                i0pt(chnum) = i0pt(chnum) + NoPage
-            Else
-                ' Needs imax greater than imin, since their difference is the Mod divisor.
-                i0pt(chnum) = (NoPage - (imax(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imin(chnum)
-            End If
-            ' The new start must lie within the track bar's Minimum..Maximum, or the Value setter
-            ' throws ArgumentOutOfRangeException.
-            trkXMove.Value = i0pt(chnum)
+            If chnum <> 0 Then
+                ' X move
+                If imax(chnum) - i0pt(chnum) >= NoPage Then
+                    i0pt(chnum) = i0pt(chnum) + NoPage
+                Else
+                    ' Needs imax greater than imin, since their difference is the Mod divisor.
+                    i0pt(chnum) = (NoPage - (imax(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imin(chnum)
+                End If
+                ' The new start must lie within the track bar's Minimum..Maximum, or the Value setter
+                ' throws ArgumentOutOfRangeException.
+                trkXMove.Value = i0pt(chnum)
 
-            ' Column d0 = 1 of the sample at the new start. This one value is passed to every
-            ' visible channel's trace and readout, so all traces follow the selected channel's
-            ' position.
-            sd0(chnum) = sng(i0pt(chnum), d0)
+                ' Column d0 = 1 of the sample at the new start. This one value is passed to every
+                ' visible channel's trace and readout, so all traces follow the selected channel's
+                ' position.
+                sd0(chnum) = sng(i0pt(chnum), d0)
+            End If
 
             ' Traces are drawn for channels 1 to 4 in order. Only the option-selected channel
             ' writes the readout.
@@ -217,18 +219,20 @@ Partial Public Class FMOSCL
                 sng = sngCH4
             End If
 
-            ' X move
-            If imin(chnum) - i0pt(chnum) <= NoPage Then
-                i0pt(chnum) = i0pt(chnum) + NoPage
-            Else
-                ' Needs imax greater than imin, since their difference is the Mod divisor.
-                i0pt(chnum) = (NoPage - (imin(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imax(chnum) + 1
-            End If
-            trkXMove.Value = i0pt(chnum)
+            If chnum <> 0 Then
+                ' X move
+                If imin(chnum) - i0pt(chnum) <= NoPage Then
+                    i0pt(chnum) = i0pt(chnum) + NoPage
+                Else
+                    ' Needs imax greater than imin, since their difference is the Mod divisor.
+                    i0pt(chnum) = (NoPage - (imin(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imax(chnum) + 1
+                End If
+                trkXMove.Value = i0pt(chnum)
 
-            ' The selected channel's sample at the new start drives every visible trace and the
-            ' readout below.
-            sd0(chnum) = sng(i0pt(chnum), d0)
+                ' The selected channel's sample at the new start drives every visible trace and the
+                ' readout below.
+                sd0(chnum) = sng(i0pt(chnum), d0)
+            End If
 
             If chkCH1.Checked And Not cmbListFile1.SelectedItem = "" Then
                 ' CH1
@@ -353,17 +357,19 @@ Partial Public Class FMOSCL
                 sng = sngCH4
             End If
 
-            ' X move
-            If imin(chnum) - i0pt(chnum) <= NoPage Then
-                i0pt(chnum) = i0pt(chnum) + NoPage
-            Else
-                ' Needs imax greater than imin, since their difference is the Mod divisor.
-                i0pt(chnum) = (NoPage - (imin(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imax(chnum)
-            End If
-            ' The wrapped start must also fit the track bar's range, or the Value setter throws.
-            trkXMove.Value = i0pt(chnum)
+            If chnum <> 0 Then
+                ' X move
+                If imin(chnum) - i0pt(chnum) <= NoPage Then
+                    i0pt(chnum) = i0pt(chnum) + NoPage
+                Else
+                    ' Needs imax greater than imin, since their difference is the Mod divisor.
+                    i0pt(chnum) = (NoPage - (imin(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imax(chnum)
+                End If
+                ' The wrapped start must also fit the track bar's range, or the Value setter throws.
+                trkXMove.Value = i0pt(chnum)
 
-            sd0(chnum) = sng(i0pt(chnum), d0)
+                sd0(chnum) = sng(i0pt(chnum), d0)
+            End If
 
             If chkCH1.Checked And Not cmbListFile1.SelectedItem = "" Then
                 ' CH1

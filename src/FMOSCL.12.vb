@@ -3,9 +3,8 @@ Partial Public Class FMOSCL
 
     '*     X Move touch                                            
     Private Sub btnmnnn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnmnnn.Click
-        ' Each click moves the selected channel's start index 100 samples left. The selected
-        ' channel must have a file chosen; otherwise iX stays 0 and sngTemp stays Nothing when it
-        ' is indexed below.
+        ' Each click moves the selected channel's start index 100 samples left. When the selected
+        ' channel has no file chosen, iX stays 0 and no start index moves.
         Dim key_value, i, iX As Integer
         Dim sngTemp(,) As Single
         If (chkXmove.Checked = True) Then
@@ -47,22 +46,24 @@ Partial Public Class FMOSCL
                 iX = 4
                 sngTemp = sngCH4
             End If
-            ' Shift in place while at least 100 samples remain above imin.
-            If (imin(iX) - i0pt(iX)) <= key_value Then '*** 終端の確認 左 ***
-                i0pt(iX) = i0pt(iX) + key_value
-            Else '*** 終端の回り込み処理 ***
-                ' Wrap past imin to the top end. With imin 0, imax 1000 and i0pt 50, this gives
-                ' (-100 + 50) Mod 1000 + 1000 = 950. VB Mod keeps the dividend's sign, so the
-                ' result lands below imax. imax must exceed imin, because integer Mod by zero
-                ' throws.
-                i0pt(iX) = ((key_value - (imin(iX) - i0pt(iX))) Mod (imax(iX) - imin(iX))) + imax(iX)
+            If iX <> 0 Then
+                ' Shift in place while at least 100 samples remain above imin.
+                If (imin(iX) - i0pt(iX)) <= key_value Then '*** 終端の確認 左 ***
+                    i0pt(iX) = i0pt(iX) + key_value
+                Else '*** 終端の回り込み処理 ***
+                    ' Wrap past imin to the top end. With imin 0, imax 1000 and i0pt 50, this gives
+                    ' (-100 + 50) Mod 1000 + 1000 = 950. VB Mod keeps the dividend's sign, so the
+                    ' result lands below imax. imax must exceed imin, because integer Mod by zero
+                    ' throws.
+                    i0pt(iX) = ((key_value - (imin(iX) - i0pt(iX))) Mod (imax(iX) - imin(iX))) + imax(iX)
+                End If
+                ' A TrackBar throws ArgumentOutOfRangeException outside Minimum..Maximum, so its range
+                ' must cover imin to imax.
+                trkXMove.Value = i0pt(iX)
+                ' Every visible channel below is passed this same sd0(iX), taken from the selected
+                ' channel.
+                sd0(iX) = sngTemp(i0pt(iX), i)
             End If
-            ' A TrackBar throws ArgumentOutOfRangeException outside Minimum..Maximum, so its range
-            ' must cover imin to imax.
-            trkXMove.Value = i0pt(iX)
-            ' Every visible channel below is passed this same sd0(iX), taken from the selected
-            ' channel.
-            sd0(iX) = sngTemp(i0pt(iX), i)
             If chkCH1.Checked = True And Not cmbListFile1.SelectedItem = "" Then
                 ' Each channel gets its own volt/div and vertical origin but a shared time/div.
                 objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(1)), sgl0px, _

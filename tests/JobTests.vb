@@ -145,6 +145,13 @@ Public Class JobTests
         Slide(frm.trkXMove, 701)
         Assert.Equal(0.002F, Data.sd0(1))
         Assert.True(Painted(frm.picStatus.Image, New Rectangle(9, frm.picStatus.Height \ 2 - 21, 90, 16)) > 0)
+        ' a chosen channel without a file has no origin to move
+        frm.optCH2.Checked = True
+        For Each button In {frm.btnmppp, frm.btnmn, frm.btnmnn, frm.btnmnnn}
+            button.PerformClick()
+        Next
+        Assert.Equal(701, Data.i0pt(1))
+        Assert.True(Pixels(frm.picBox.Image, Data.col(0)) > 0)
     End Sub
 
     <Fact>
@@ -179,6 +186,12 @@ Public Class JobTests
         Assert.True(frm.chkCH2.Checked)
         Assert.Equal(0, Pixels(frm.picBox.Image, Data.col(0)))
         Assert.True(Pixels(frm.picBox.Image, Data.col(1)) > 0)
+        ' a hidden channel keeps its file and stays hidden
+        Drop(frm.cmbListFile1, Sine(1001, -0.005))
+        frm.chkCH1.Checked = False
+        frm.tsbCH1Close.PerformClick()
+        Assert.Single(frm.cmbListFile1.Items)
+        Assert.Equal(0, Pixels(frm.picBox.Image, Data.col(0)))
     End Sub
 
     <Fact>
