@@ -395,9 +395,7 @@ Partial Public Class FMOSCL
             i = 4
         End If
 
-        ' Channel 1 is drawn whenever an item is still selected in its list. This test does not
-        ' look at chkCH1.
-        If cmbListFile1.SelectedItem <> "" Then
+        If chkCH1.Checked = True And cmbListFile1.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(1)), _
                                sgl0px, sgl0py(1), sd0(i), sngCH1, col(0))
         End If

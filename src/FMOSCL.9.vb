@@ -38,7 +38,7 @@ Partial Public Class FMOSCL
         ' Every trace gets sd0(Tch), the target channel's shift, so all channels move together
         ' along the time axis.
         If chkCH1.Checked = True And cmbListFile1.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(1)), sgl0px, sgl0py(1), sd0(Tch), sngCH1, col(0))
-        If cmbListFile2.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(2)), sgl0px, sgl0py(2), sd0(Tch), sngCH2, col(1))
+        If chkCH2.Checked = True And cmbListFile2.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(2)), sgl0px, sgl0py(2), sd0(Tch), sngCH2, col(1))
         If chkCH3.Checked = True And cmbListFile3.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(3)), sgl0px, sgl0py(3), sd0(Tch), sngCH3, col(2))
         If chkCH4.Checked = True And cmbListFile4.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(4)), sgl0px, sgl0py(4), sd0(Tch), sngCH4, col(3))
 
@@ -104,7 +104,7 @@ Partial Public Class FMOSCL
 
         If chkCH1.Checked = True And cmbListFile1.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(1)), sgl0px, sgl0py(1), sd0(Tch), sngCH1, col(0))
         If chkCH2.Checked = True And cmbListFile2.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(2)), sgl0px, sgl0py(2), sd0(Tch), sngCH2, col(1))
-        If cmbListFile3.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(3)), sgl0px, sgl0py(3), sd0(Tch), sngCH3, col(2))
+        If chkCH3.Checked = True And cmbListFile3.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(3)), sgl0px, sgl0py(3), sd0(Tch), sngCH3, col(2))
         If chkCH4.Checked = True And cmbListFile4.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(4)), sgl0px, sgl0py(4), sd0(Tch), sngCH4, col(3))
 
         '縦プロット削除
@@ -164,7 +164,7 @@ Partial Public Class FMOSCL
         If chkCH1.Checked = True And cmbListFile1.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(1)), sgl0px, sgl0py(1), sd0(Tch), sngCH1, col(0))
         If chkCH2.Checked = True And cmbListFile2.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(2)), sgl0px, sgl0py(2), sd0(Tch), sngCH2, col(1))
         If chkCH3.Checked = True And cmbListFile3.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(3)), sgl0px, sgl0py(3), sd0(Tch), sngCH3, col(2))
-        If cmbListFile4.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(4)), sgl0px, sgl0py(4), sd0(Tch), sngCH4, col(3))
+        If chkCH4.Checked = True And cmbListFile4.SelectedItem <> "" Then objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(4)), sgl0px, sgl0py(4), sd0(Tch), sngCH4, col(3))
 
         '縦プロット削除
         If chkCH1.Checked Or chkCH2.Checked Or chkCH3.Checked Or chkCH4.Checked Then objBMP = rmProto(objBMP, PadX, PadY)
