@@ -57,9 +57,21 @@ Public Class fclsVread
             End If
             Close()
         Else
-            ' Each pass fills slot ich of ispt, iipt, iept and idpt. The sample array is the one
-            ' picked above; only sgl0py(ich) changes between passes.
+            ' Each pass fills slot ich of ispt, iipt, iept and idpt from that channel's own samples
+            ' when it is shown; a channel not shown keeps the array of the last one picked.
             For ich = 1 To 4
+                If ich = 1 And CType(Owner, FMOSCL).chkCH1.Checked = True And CType(Owner, FMOSCL).cmbListFile1.SelectedItem <> "" Then
+                    sdat = sngCH1
+                End If
+                If ich = 2 And CType(Owner, FMOSCL).chkCH2.Checked = True And CType(Owner, FMOSCL).cmbListFile2.SelectedItem <> "" Then
+                    sdat = sngCH2
+                End If
+                If ich = 3 And CType(Owner, FMOSCL).chkCH3.Checked = True And CType(Owner, FMOSCL).cmbListFile3.SelectedItem <> "" Then
+                    sdat = sngCH3
+                End If
+                If ich = 4 And CType(Owner, FMOSCL).chkCH4.Checked = True And CType(Owner, FMOSCL).cmbListFile4.SelectedItem <> "" Then
+                    sdat = sngCH4
+                End If
                 ' Rows start at 1, so the upper bound of dimension 0 is the sample count. Column 1
                 ' holds time and column 2 holds voltage.
                 iLnum = sdat.GetUpperBound(j - 1)    'データの個数を求める
@@ -98,6 +110,7 @@ Public Class fclsVread
                 If dattmn < s8p(3) Or dattmx > s8p(4) Then
                     MsgBox("0点またはスケールを変更してください", MsgBoxStyle.Exclamation)
                     Close()
+                    Exit Sub
                 Else
                     ' The three cases clip the span from earliest to latest sample to the frame.
                     ' dattmd becomes the later of the earliest sample and the left edge, and
@@ -292,6 +305,7 @@ Public Class fclsVread
         objTmp.Dispose()
         objBrush.Dispose()
         objBrushW.Dispose()
+        objFont.Dispose()
         WriteValue = objBMPF
     End Function
 
@@ -363,6 +377,7 @@ Public Class fclsVread
         objTmp.DrawString("V=" & smdat(imr, 4) & "V", objFont, objBrush, 0, 32)
 
         objBrush.Dispose()
+        objFont.Dispose()
         objTmp.Dispose()
 
         WriteInfMD = objBMPF
@@ -483,7 +498,7 @@ Public Class fclsVread
     Private Sub optCH1V_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCH1V.CheckedChanged
         Dim ich, j, intDtemp As Int32
         ' Also raised on unchecking; the Checked test keeps only the newly selected button
-        ' drawing. Redraws at the channel's saved idpt without touching the trackbar.
+        ' drawing. Redraws at the channel's saved idpt and sets the trackbar to its bounds.
         If optCH1V.Checked = True And CType(Owner, FMOSCL).chkCH1.Checked = True And CType(Owner, FMOSCL).cmbListFile1.SelectedItem <> "" Then
             If CType(Owner, FMOSCL).optCH1.Checked = True Then
                 intDtemp = 1
@@ -499,6 +514,9 @@ Public Class fclsVread
             End If
             ich = 1
             j = 1
+            trkDposit.Minimum = ispt(ich)
+            trkDposit.Maximum = iept(ich)
+            trkDposit.Value = idpt(ich)
             Dim sdat1(,) As Single = sngCH1
             Dim sngYdat, sngXdat As Single
             sngYdat = 0
@@ -538,6 +556,9 @@ Public Class fclsVread
             End If
             ich = 2
             j = 1
+            trkDposit.Minimum = ispt(ich)
+            trkDposit.Maximum = iept(ich)
+            trkDposit.Value = idpt(ich)
             Dim sdat2(,) As Single = sngCH2
             Dim sngYdat, sngXdat As Single
             sngYdat = 0
@@ -577,6 +598,9 @@ Public Class fclsVread
             End If
             ich = 3
             j = 1
+            trkDposit.Minimum = ispt(ich)
+            trkDposit.Maximum = iept(ich)
+            trkDposit.Value = idpt(ich)
             Dim sdat3(,) As Single = sngCH3
             Dim sngYdat, sngXdat As Single
             sngYdat = 0
@@ -616,6 +640,9 @@ Public Class fclsVread
             End If
             ich = 4
             j = 1
+            trkDposit.Minimum = ispt(ich)
+            trkDposit.Maximum = iept(ich)
+            trkDposit.Value = idpt(ich)
             Dim sdat4(,) As Single = sngCH4
             Dim sngYdat, sngXdat As Single
             sngYdat = 0

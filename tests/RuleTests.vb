@@ -114,13 +114,17 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub ReadingOfCh2IsLabelledCh2()
+    Public Sub ReadingOfEachChannelKeepsToItsOwnSamplesAndLabel()
         Dim frm As FMOSCL = Started()
-        Drop(frm.cmbListFile1, Sine(1001, -0.005))
+        Drop(frm.cmbListFile1, Sine(301, -0.0015))
         Drop(frm.cmbListFile2, Sine(1001, -0.005))
         Using dlg As New fclsVread
             dlg.Show(frm)
+            Assert.Equal(151, dlg.trkDposit.Minimum)
+            Assert.Equal(301, dlg.trkDposit.Maximum)
             dlg.optCH2V.Checked = True
+            Assert.Equal(501, dlg.trkDposit.Minimum)
+            Assert.Equal(1001, dlg.trkDposit.Maximum)
             Dim n As Integer = dlg.trkDposit.Value
             Dim want As Bitmap = dlg.WriteValue(New Bitmap(dlg.picVread.Width, dlg.picVread.Height), 10, 5, 2, n, Data.sngCH2(n, 1), Data.sngCH2(n, 2), Data.imCnts, Data.colc(1))
             Assert.True(SameImage(want, dlg.picVread.Image))
