@@ -262,6 +262,7 @@ Partial Public Class FMOSCL
         modlg = New fclsVread
         ' Modal with this form as owner, so the viewer waits until the dialog is closed.
         modlg.ShowDialog(Me)
+        modlg.Dispose()
 
     End Sub
 
@@ -369,8 +370,8 @@ Partial Public Class FMOSCL
             objBMP = WriteCursor(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.sgl0px, Data.sgl0py(4), Data.colc(3))
             objInfBMP = WriteInfo2(objInfBMP, 10, Data.PadY, 4, Data.strTdiv(Data.intTdiv), Data.strVDiv(Data.intVdiv(4)), Data.colc(3))
         End If
-        ' Only the waveform image is assigned here, and picStatus keeps the image it already had.
         picBox.Image = objBMP                                       'exchange pictrebox
+        picStatus.Image = objInfBMP
     End Sub
 
 End Class
