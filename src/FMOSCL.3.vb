@@ -136,6 +136,8 @@ Partial Public Class FMOSCL
             objgx.DrawLine(Psub, l * sScl / 10, -sXsubsl, l * sScl / 10, sXsubsl)
         Next l
         objgx.Dispose()
+        P.Dispose()
+        Psub.Dispose()
 
         Return objBMPF
     End Function
@@ -249,6 +251,9 @@ Partial Public Class FMOSCL
             objgx.DrawLine(P, sxd(m - 1, 0), syd(m - 1, 0), sxd(m, 0), syd(m, 0))
         Next
         P.Dispose()
+        Pfig.Dispose()
+        Psub.Dispose()
+        objgx.Dispose()
 
         Return objBMPF
     End Function
@@ -293,6 +298,9 @@ Partial Public Class FMOSCL
             objgx.DrawLine(P, sxd(m - 1, 0), syd(m - 1, 0), sxd(m, 0), syd(m, 0))
         Next
         P.Dispose()
+        Pfig.Dispose()
+        Psub.Dispose()
+        objgx.Dispose()
 
         Return objBMPF
     End Function
@@ -344,6 +352,8 @@ Partial Public Class FMOSCL
         points(3) = New Point(-sPadX + 1, -sRHt / 2 - 1)
         objgx.FillPolygon(objBrush, points)
         objBrush.Dispose()
+        P.Dispose()
+        Psub.Dispose()
 
         objgx.Dispose()
 
@@ -388,6 +398,8 @@ Partial Public Class FMOSCL
         objBrush.Dispose()
         objBrush2.Dispose()
         objBrush3.Dispose()
+        P.Dispose()
+        Psub.Dispose()
 
         Return objBMPF
 
@@ -429,6 +441,8 @@ Partial Public Class FMOSCL
 
         objgx.Dispose()
         objBrush.Dispose()
+        P.Dispose()
+        Psub.Dispose()
 
         Return objBMPF
 
@@ -469,6 +483,7 @@ Partial Public Class FMOSCL
         P.Dispose()
         objgx.Dispose()
         brush.Dispose()
+        fo.Dispose()
 
 
         Return objBMPF
@@ -501,6 +516,7 @@ Partial Public Class FMOSCL
         P.Dispose()
         objgx.Dispose()
         brush.Dispose()
+        fo.Dispose()
 
 
         Return objBMPF
@@ -540,6 +556,7 @@ Partial Public Class FMOSCL
             objgx.DrawString("t=" & smdat(i, 3) & "s", fo, brush, 0, 17)
             objgx.DrawString("V=" & smdat(i, 4) & "V", fo, brush, 0, 32)
             brush.Dispose()
+            fo.Dispose()
 
         Next
 
