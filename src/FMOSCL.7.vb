@@ -317,10 +317,10 @@ Partial Public Class FMOSCL
         If optCH3.Checked Then : lcnt = 3 : End If
         If optCH4.Checked Then : lcnt = 4 : End If
 
-        If chkCH1.Checked And (cmbListFile1.SelectedItem <> "") And chkXmove.Checked = True And optCH1.Checked = True Then
+        If (cmbListFile1.SelectedItem <> "") And chkXmove.Checked = True And optCH1.Checked = True Then
             ' The range is set before Value so the new Value falls inside it, since TrackBar
-            ' rejects a Value outside Minimum to Maximum. This only happens when channel 1 is
-            ' shown with a file, Xmove is on and channel 1 is the option-selected channel.
+            ' rejects a Value outside Minimum to Maximum. This only happens when channel 1 has
+            ' a file, Xmove is on and channel 1 is the option-selected channel, shown or not.
             trkXMove.Minimum = Data.imin(i0Col)
             trkXMove.Maximum = Data.imax(i0Col)
             trkXMove.Value = Data.i0pt(i0Col)

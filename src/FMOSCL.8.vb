@@ -66,7 +66,7 @@ Partial Public Class FMOSCL
         End If
 
         '*** move the proto to the center together if the box is checked
-        If chkCH2.Checked And cmbListFile2.SelectedItem <> "" And chkXmove.Checked And optCH2.Checked Then
+        If cmbListFile2.SelectedItem <> "" And chkXmove.Checked And optCH2.Checked Then
             trkXMove.Minimum = imin(i)
             trkXMove.Maximum = imax(i)
             ' Value is set last because a TrackBar rejects a Value outside Minimum..Maximum. i0pt
@@ -184,7 +184,7 @@ Partial Public Class FMOSCL
         End If
 
         '*** move the proto to the center together if the box is checked
-        If chkCH3.Checked And cmbListFile3.SelectedItem <> "" And chkXmove.Checked And optCH3.Checked Then
+        If cmbListFile3.SelectedItem <> "" And chkXmove.Checked And optCH3.Checked Then
             trkXMove.Minimum = imin(i)
             trkXMove.Maximum = imax(i)
             trkXMove.Value = i0pt(i)
@@ -297,7 +297,7 @@ Partial Public Class FMOSCL
         End If
 
         '*** move the proto to the center together if the box is checked
-        If chkCH4.Checked And cmbListFile4.SelectedItem <> "" And chkXmove.Checked And optCH4.Checked Then
+        If cmbListFile4.SelectedItem <> "" And chkXmove.Checked And optCH4.Checked Then
             trkXMove.Minimum = imin(i)
             trkXMove.Maximum = imax(i)
             trkXMove.Value = i0pt(i)

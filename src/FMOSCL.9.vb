@@ -243,19 +243,19 @@ Partial Public Class FMOSCL
                 ' Column 1 of the data array is the one searched and the one whose value becomes
                 ' the shift.
                 Tch = 1
-                If optCH1.Checked = True And chkCH1.Checked = True And cmbListFile1.SelectedItem <> "" Then
+                If optCH1.Checked = True And cmbListFile1.SelectedItem <> "" Then
                     TargetCh = 1
                     csngDataX = sngCH1
                 End If
-                If optCH2.Checked = True And chkCH2.Checked = True And cmbListFile2.SelectedItem <> "" Then
+                If optCH2.Checked = True And cmbListFile2.SelectedItem <> "" Then
                     TargetCh = 2
                     csngDataX = sngCH2
                 End If
-                If optCH3.Checked = True And chkCH3.Checked = True And cmbListFile3.SelectedItem <> "" Then
+                If optCH3.Checked = True And cmbListFile3.SelectedItem <> "" Then
                     TargetCh = 3
                     csngDataX = sngCH3
                 End If
-                If optCH4.Checked = True And chkCH4.Checked = True And cmbListFile4.SelectedItem <> "" Then
+                If optCH4.Checked = True And cmbListFile4.SelectedItem <> "" Then
                     TargetCh = 4
                     csngDataX = sngCH4
                 End If
@@ -318,26 +318,34 @@ Partial Public Class FMOSCL
                 'X移動対象チャンネルかつ、と
                 If chkCH1.Checked = True And cmbListFile1.SelectedItem <> "" Then
                     Tch1 = 1
-                    ' Each drawn channel sets the slider in turn, so the highest-numbered checked
-                    ' channel decides its final position.
+                    ' Each drawn channel sets the slider's range and position in turn, so the
+                    ' highest-numbered checked channel decides them.
+                    trkXMove.Minimum = imin(Tch1)
+                    trkXMove.Maximum = imax(Tch1)
                     trkXMove.Value = i0pt(Tch1)
                     If chkCH1.Checked = True Then WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(1)), sgl0px, sgl0py(1), sd0(Tch1), sngCH1, col(0))
 
                 End If
                 If chkCH2.Checked = True And cmbListFile2.SelectedItem <> "" Then
                     Tch1 = 2
+                    trkXMove.Minimum = imin(Tch1)
+                    trkXMove.Maximum = imax(Tch1)
                     trkXMove.Value = i0pt(Tch1)
                     If chkCH2.Checked = True Then WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(2)), sgl0px, sgl0py(2), sd0(Tch1), sngCH2, col(1))
 
                 End If
                 If chkCH3.Checked = True And cmbListFile3.SelectedItem <> "" Then
                     Tch1 = 3
+                    trkXMove.Minimum = imin(Tch1)
+                    trkXMove.Maximum = imax(Tch1)
                     trkXMove.Value = i0pt(Tch1)
                     If chkCH3.Checked = True Then WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(3)), sgl0px, sgl0py(3), sd0(Tch1), sngCH3, col(2))
 
                 End If
                 If chkCH4.Checked = True And cmbListFile4.SelectedItem <> "" Then
                     Tch1 = 4
+                    trkXMove.Minimum = imin(Tch1)
+                    trkXMove.Maximum = imax(Tch1)
                     trkXMove.Value = i0pt(Tch1)
                     If chkCH4.Checked = True Then WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(4)), sgl0px, sgl0py(4), sd0(Tch1), sngCH4, col(3))
 

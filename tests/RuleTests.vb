@@ -30,6 +30,9 @@ Public Class RuleTests
         ' row 501 of the last file would be past its end
         frm.cmbListFile1.SelectedIndex = 2
         Assert.Equal(1, Data.i0pt(1))
+        Drop(frm.cmbListFile2, Sine(1001, -0.005), Sine(500, 0))
+        frm.cmbListFile2.SelectedIndex = 1
+        Assert.Equal(1, Data.i0pt(2))
         frm.chkXmove.Checked = True
         Assert.Equal(1, frm.trkXMove.Value)
     End Sub
@@ -64,6 +67,21 @@ Public Class RuleTests
         frm.optCH1.Checked = True
         Assert.Equal(1001, frm.trkXMove.Maximum)
         Assert.Equal(501, frm.trkXMove.Value)
+        ' X-move off leaves the slider on the last shown channel, within that channel's range
+        frm.optCH2.Checked = True
+        frm.chkXmove.Checked = False
+        Assert.Equal(500, frm.trkXMove.Maximum)
+        Assert.Equal(201, frm.trkXMove.Value)
+        ' a hidden chosen channel takes the slider too, on X-move and on a new file
+        frm.chkCH1.Checked = False
+        frm.optCH1.Checked = True
+        frm.chkXmove.Checked = True
+        Assert.Equal(1001, frm.trkXMove.Maximum)
+        frm.cmbListFile1.Items.Add(Sine(300, -0.001))
+        frm.cmbListFile1.SelectedIndex = 1
+        Assert.Equal(300, frm.trkXMove.Maximum)
+        frm.btnmp.PerformClick()
+        Assert.Equal(102, frm.trkXMove.Value)
     End Sub
 
     <Fact>
