@@ -5,6 +5,10 @@ Imports System.IO.File
 Partial Public Class FMOSCL
     Inherits System.Windows.Forms.Form
 
+#Region " Windows Form Designer generated code "
+
+#End Region
+
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
