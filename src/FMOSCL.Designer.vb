@@ -11,7 +11,7 @@ Partial Class FMOSCL
         Me.picBox = New System.Windows.Forms.PictureBox
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip
         Me.tsbSave = New System.Windows.Forms.ToolStripButton
-        Me.tdbAllClose = New System.Windows.Forms.ToolStripButton
+        Me.tsbAllClose = New System.Windows.Forms.ToolStripButton
         Me.tsbVread = New System.Windows.Forms.ToolStripButton
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
         Me.cmbListFile2 = New System.Windows.Forms.ComboBox
@@ -31,16 +31,16 @@ Partial Class FMOSCL
         Me.lblVdiv = New System.Windows.Forms.Label
         Me.MenuStrip2 = New System.Windows.Forms.MenuStrip
         Me.mnuFile = New System.Windows.Forms.ToolStripMenuItem
-        Me.mnuFileOpem = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuFileOpen = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuCH1Opn = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuCH2Opn = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuCH3Opn = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuCH4Opn = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuFileClose = New System.Windows.Forms.ToolStripMenuItem
-        Me.tsbCH1Close = New System.Windows.Forms.ToolStripMenuItem
-        Me.tsbCH2Close = New System.Windows.Forms.ToolStripMenuItem
-        Me.tsbCH3Close = New System.Windows.Forms.ToolStripMenuItem
-        Me.tsbCH4Close = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuCH1Close = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuCH2Close = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuCH3Close = New System.Windows.Forms.ToolStripMenuItem
+        Me.mnuCH4Close = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuImgOut = New System.Windows.Forms.ToolStripMenuItem
         Me.終了ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
@@ -101,7 +101,7 @@ Partial Class FMOSCL
         '
         'ToolStrip1
         '
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbSave, Me.tdbAllClose, Me.tsbVread})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbSave, Me.tsbAllClose, Me.tsbVread})
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 26)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(848, 25)
@@ -117,14 +117,14 @@ Partial Class FMOSCL
         Me.tsbSave.Size = New System.Drawing.Size(23, 22)
         Me.tsbSave.Text = "データをセーブする"
         '
-        'tdbAllClose
+        'tsbAllClose
         '
-        Me.tdbAllClose.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tdbAllClose.Image = CType(resources.GetObject("tdbAllClose.Image"), System.Drawing.Image)
-        Me.tdbAllClose.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.tdbAllClose.Name = "tdbAllClose"
-        Me.tdbAllClose.Size = New System.Drawing.Size(23, 22)
-        Me.tdbAllClose.Text = "全てを閉じる"
+        Me.tsbAllClose.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tsbAllClose.Image = CType(resources.GetObject("tsbAllClose.Image"), System.Drawing.Image)
+        Me.tsbAllClose.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tsbAllClose.Name = "tsbAllClose"
+        Me.tsbAllClose.Size = New System.Drawing.Size(23, 22)
+        Me.tsbAllClose.Text = "全てを閉じる"
         '
         'tsbVread
         '
@@ -289,17 +289,17 @@ Partial Class FMOSCL
         '
         'mnuFile
         '
-        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFileOpem, Me.mnuFileClose, Me.mnuImgOut, Me.終了ToolStripMenuItem})
+        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFileOpen, Me.mnuFileClose, Me.mnuImgOut, Me.終了ToolStripMenuItem})
         Me.mnuFile.Name = "mnuFile"
         Me.mnuFile.Size = New System.Drawing.Size(85, 22)
         Me.mnuFile.Text = "ファイル(&F)"
         '
-        'mnuFileOpem
+        'mnuFileOpen
         '
-        Me.mnuFileOpem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCH1Opn, Me.mnuCH2Opn, Me.mnuCH3Opn, Me.mnuCH4Opn})
-        Me.mnuFileOpem.Name = "mnuFileOpem"
-        Me.mnuFileOpem.Size = New System.Drawing.Size(190, 22)
-        Me.mnuFileOpem.Text = "ファイルを開く(&O)"
+        Me.mnuFileOpen.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCH1Opn, Me.mnuCH2Opn, Me.mnuCH3Opn, Me.mnuCH4Opn})
+        Me.mnuFileOpen.Name = "mnuFileOpen"
+        Me.mnuFileOpen.Size = New System.Drawing.Size(190, 22)
+        Me.mnuFileOpen.Text = "ファイルを開く(&O)"
         '
         'mnuCH1Opn
         '
@@ -329,36 +329,36 @@ Partial Class FMOSCL
         '
         'mnuFileClose
         '
-        Me.mnuFileClose.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsbCH1Close, Me.tsbCH2Close, Me.tsbCH3Close, Me.tsbCH4Close})
+        Me.mnuFileClose.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCH1Close, Me.mnuCH2Close, Me.mnuCH3Close, Me.mnuCH4Close})
         Me.mnuFileClose.Name = "mnuFileClose"
         Me.mnuFileClose.Size = New System.Drawing.Size(190, 22)
         Me.mnuFileClose.Text = "ファイルを閉じる(&C)"
         '
-        'tsbCH1Close
+        'mnuCH1Close
         '
-        Me.tsbCH1Close.Name = "tsbCH1Close"
-        Me.tsbCH1Close.Size = New System.Drawing.Size(152, 22)
-        Me.tsbCH1Close.Text = "CH1(&1)"
+        Me.mnuCH1Close.Name = "mnuCH1Close"
+        Me.mnuCH1Close.Size = New System.Drawing.Size(152, 22)
+        Me.mnuCH1Close.Text = "CH1(&1)"
         '
-        'tsbCH2Close
+        'mnuCH2Close
         '
-        Me.tsbCH2Close.Name = "tsbCH2Close"
-        Me.tsbCH2Close.Size = New System.Drawing.Size(152, 22)
-        Me.tsbCH2Close.Text = "CH2(&2)"
+        Me.mnuCH2Close.Name = "mnuCH2Close"
+        Me.mnuCH2Close.Size = New System.Drawing.Size(152, 22)
+        Me.mnuCH2Close.Text = "CH2(&2)"
         '
-        'tsbCH3Close
+        'mnuCH3Close
         '
-        Me.tsbCH3Close.Enabled = False
-        Me.tsbCH3Close.Name = "tsbCH3Close"
-        Me.tsbCH3Close.Size = New System.Drawing.Size(152, 22)
-        Me.tsbCH3Close.Text = "CH3(&3)"
+        Me.mnuCH3Close.Enabled = False
+        Me.mnuCH3Close.Name = "mnuCH3Close"
+        Me.mnuCH3Close.Size = New System.Drawing.Size(152, 22)
+        Me.mnuCH3Close.Text = "CH3(&3)"
         '
-        'tsbCH4Close
+        'mnuCH4Close
         '
-        Me.tsbCH4Close.Enabled = False
-        Me.tsbCH4Close.Name = "tsbCH4Close"
-        Me.tsbCH4Close.Size = New System.Drawing.Size(152, 22)
-        Me.tsbCH4Close.Text = "CH4(&4)"
+        Me.mnuCH4Close.Enabled = False
+        Me.mnuCH4Close.Name = "mnuCH4Close"
+        Me.mnuCH4Close.Size = New System.Drawing.Size(152, 22)
+        Me.mnuCH4Close.Text = "CH4(&4)"
         '
         'mnuImgOut
         '

@@ -359,7 +359,7 @@ Partial Public Class FMOSCL
     ''' Removes channel 1's file from its list and redraws the remaining channels with the current
     ''' reference offset.
     ''' </summary>
-    Private Sub tsbCH1Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbCH1Close.Click
+    Private Sub mnuCH1Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCH1Close.Click
         ' Removal happens only after something has been drawn and channel 1 is shown with a file
         ' selected.
         If picBox.Image IsNot Nothing Then

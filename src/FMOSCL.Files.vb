@@ -171,7 +171,7 @@ Partial Public Class FMOSCL
 
     End Sub
 
-    Private Sub tdbAllClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tdbAllClose.Click
+    Private Sub tsbAllClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbAllClose.Click
         ' Is and = have equal precedence and evaluate left to right, so this reads as (Image Is
         ' Nothing) = False, that is, an image is shown.
         If picBox.Image Is Nothing = False Then

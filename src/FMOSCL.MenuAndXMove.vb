@@ -5,7 +5,7 @@ Partial Public Class FMOSCL
     ''' Removes channel 2's selected file and rebuilds the whole display, so the grid, traces,
     ''' cursors and info strip all match the channels left checked.
     ''' </summary>
-    Private Sub tsbCH2Close_Click(sender As Object, e As EventArgs) Handles tsbCH2Close.Click
+    Private Sub mnuCH2Close_Click(sender As Object, e As EventArgs) Handles mnuCH2Close.Click
 
         ' With a late-bound comparison, an empty selection (Nothing) compares equal to "", so
         ' nothing is removed when no file is selected. When the test passes, SelectedIndex is at
@@ -79,7 +79,7 @@ Partial Public Class FMOSCL
     ''' <summary>
     ''' Same steps as the channel 2 close, for channel 3.
     ''' </summary>
-    Private Sub tsbCH3Close_Click(sender As Object, e As EventArgs) Handles tsbCH3Close.Click
+    Private Sub mnuCH3Close_Click(sender As Object, e As EventArgs) Handles mnuCH3Close.Click
 
         If picBox.Image IsNot Nothing AndAlso chkCH3.Checked = True And cmbListFile3.SelectedItem <> "" Then
             cmbListFile3.Items.RemoveAt(cmbListFile3.SelectedIndex)
@@ -139,7 +139,7 @@ Partial Public Class FMOSCL
     ''' <summary>
     ''' Same steps as the channel 2 close, for channel 4.
     ''' </summary>
-    Private Sub tsbCH4Close_Click(sender As Object, e As EventArgs) Handles tsbCH4Close.Click
+    Private Sub mnuCH4Close_Click(sender As Object, e As EventArgs) Handles mnuCH4Close.Click
         If picBox.Image IsNot Nothing AndAlso chkCH4.Checked = True And cmbListFile4.SelectedItem <> "" Then
             cmbListFile4.Items.RemoveAt(cmbListFile4.SelectedIndex)
             chkCH4.Checked = False

@@ -54,7 +54,7 @@ Partial Public Class FMOSCL
     Friend WithEvents lblVdiv As System.Windows.Forms.Label
     Friend WithEvents MenuStrip2 As System.Windows.Forms.MenuStrip
     Friend WithEvents mnuFile As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnuFileOpem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileOpen As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuFileClose As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuImgOut As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuCH1Opn As System.Windows.Forms.ToolStripMenuItem
@@ -66,17 +66,17 @@ Partial Public Class FMOSCL
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents tdbAllClose As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbAllClose As System.Windows.Forms.ToolStripButton
     Friend WithEvents tsbSave As System.Windows.Forms.ToolStripButton
     Friend WithEvents optCH4 As System.Windows.Forms.RadioButton
     Friend WithEvents optCH3 As System.Windows.Forms.RadioButton
     Friend WithEvents optCH2 As System.Windows.Forms.RadioButton
     Friend WithEvents optCH1 As System.Windows.Forms.RadioButton
     Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
-    Friend WithEvents tsbCH1Close As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tsbCH2Close As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tsbCH3Close As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tsbCH4Close As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCH1Close As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCH2Close As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCH3Close As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCH4Close As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents picStatus As System.Windows.Forms.PictureBox
     Friend WithEvents 終了ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ofdSelectFile As System.Windows.Forms.OpenFileDialog

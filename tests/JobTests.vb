@@ -180,7 +180,7 @@ Public Class JobTests
         Dim frm As FMOSCL = Started()
         Drop(frm.cmbListFile1, Sine(1001, -0.005))
         Drop(frm.cmbListFile2, Sine(300, -0.001))
-        frm.tsbCH1Close.PerformClick()
+        frm.mnuCH1Close.PerformClick()
         Assert.Empty(frm.cmbListFile1.Items)
         Assert.False(frm.chkCH1.Checked)
         Assert.True(frm.chkCH2.Checked)
@@ -189,7 +189,7 @@ Public Class JobTests
         ' a hidden channel keeps its file and stays hidden
         Drop(frm.cmbListFile1, Sine(1001, -0.005))
         frm.chkCH1.Checked = False
-        frm.tsbCH1Close.PerformClick()
+        frm.mnuCH1Close.PerformClick()
         Assert.Single(frm.cmbListFile1.Items)
         Assert.Equal(0, Pixels(frm.picBox.Image, Data.col(0)))
     End Sub
@@ -199,7 +199,7 @@ Public Class JobTests
         Dim frm As FMOSCL = Started()
         Drop(frm.cmbListFile1, Sine(1001, -0.005))
         Drop(frm.cmbListFile2, Sine(300, -0.001))
-        frm.tdbAllClose.PerformClick()
+        frm.tsbAllClose.PerformClick()
         Assert.Empty(frm.cmbListFile1.Items)
         Assert.Empty(frm.cmbListFile2.Items)
         Assert.False(frm.chkCH1.Checked Or frm.chkCH2.Checked)

@@ -156,7 +156,7 @@ Public Class RuleTests
         For Each c As Control In {frm.cmbListFile3, frm.cmbListFile4, frm.chkCH3, frm.chkCH4, frm.optCH3, frm.optCH4}
             Assert.False(c.Enabled, c.Name)
         Next
-        For Each m As ToolStripItem In {frm.mnuCH3Opn, frm.mnuCH4Opn, frm.tsbCH3Close, frm.tsbCH4Close, frm.mnuImgOut}
+        For Each m As ToolStripItem In {frm.mnuCH3Opn, frm.mnuCH4Opn, frm.mnuCH3Close, frm.mnuCH4Close, frm.mnuImgOut}
             Assert.False(m.Enabled, m.Name)
         Next
         Using dlg As New fclsVread
