@@ -12,7 +12,7 @@ Partial Public Class FMOSCL
         i = 2
         If cmbListFile2.SelectedItem = "" Then Exit Sub
         '******************************************************************
-        sngCH2 = rDat(CStr(cmbListFile2.SelectedItem), 0) 'read data from file
+        sngCH2 = rDat(cmbListFile2.SelectedItem, 0) 'read data from file
 
         '*** clear both pictures
         objBMP = EraseCursor(objBMP, PadX, PadY)
@@ -27,7 +27,7 @@ Partial Public Class FMOSCL
         imin(i) = 1
         ' GetUpperBound(0) is the last valid row, so the loop below runs up to and including it.
         ' Rows start at 1 here, so row 0 is never searched.
-        imax(i) = CInt(sngCH2.GetUpperBound(0))
+        imax(i) = sngCH2.GetUpperBound(0)
 
         'find the center of X point
         Dim dInd As Integer
@@ -137,7 +137,7 @@ Partial Public Class FMOSCL
         i = 3
         If cmbListFile3.SelectedItem = "" Then Exit Sub
         '******************************************************************
-        sngCH3 = rDat(CStr(cmbListFile3.SelectedItem), 0) 'read data from file
+        sngCH3 = rDat(cmbListFile3.SelectedItem, 0) 'read data from file
 
         '*** clear both pictures
         objBMP = EraseCursor(objBMP, PadX, PadY)
@@ -150,7 +150,7 @@ Partial Public Class FMOSCL
 
         '*** calculate min and max for X value
         imin(i) = 1
-        imax(i) = CInt(sngCH3.GetUpperBound(0))
+        imax(i) = sngCH3.GetUpperBound(0)
 
         'find the center of X point
         Dim dInd As Integer
@@ -250,7 +250,7 @@ Partial Public Class FMOSCL
         i = 4
         If cmbListFile4.SelectedItem = "" Then Exit Sub
         '******************************************************************
-        sngCH4 = rDat(CStr(cmbListFile4.SelectedItem), 0) 'read data from file
+        sngCH4 = rDat(cmbListFile4.SelectedItem, 0) 'read data from file
 
         '*** clear both pictures
         objBMP = EraseCursor(objBMP, PadX, PadY)
@@ -263,7 +263,7 @@ Partial Public Class FMOSCL
 
         '*** calculate min and max for X value
         imin(i) = 1
-        imax(i) = CInt(sngCH4.GetUpperBound(0))
+        imax(i) = sngCH4.GetUpperBound(0)
 
         'find the center of X point
         Dim dInd As Integer
