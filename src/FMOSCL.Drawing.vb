@@ -142,8 +142,8 @@ Partial Public Class FMOSCL
         Return objBMPF
     End Function
     Public Function rDat(ByVal filename As String, ByVal intOmit As Int32) As Single(,)
-        Dim i, ik, iu, m As Int32
-        Dim Cols, Rows, Lines As Int32
+        Dim i, ik, iu As Int32
+        Dim Cols, Lines As Int32
         Dim fp, fpx As System.IO.StreamReader
         Dim temp() As String
         Dim tempb() As String
@@ -218,17 +218,11 @@ Partial Public Class FMOSCL
     End Function
 
     Public Function WriteFig(ByVal objBMPF As Bitmap, ByVal sPadX As Single, ByVal sPadY As Single, ByVal sScl As Single, ByVal xRange As Single, ByVal yRange As Single, ByVal sngDat(,) As Single) As Bitmap
-        Dim P, Psub, Pfig As Pen
+        Dim P As Pen
         Dim objgx As Graphics = Graphics.FromImage(objBMPF)
-        Dim iWd As Single = objBMPF.Width
         Dim iHt As Single = objBMPF.Height
-        Dim sRWd As Single = iWd - sPadX * 2
-        Dim sRHt As Single = iHt - sPadY * 2
         Dim i, j As Int32
-        Dim s1Div As Single = 1
 
-        Pfig = New Pen(Color.White, 1.5F)
-        Psub = New Pen(Color.White, 0.5F)
         objgx.TranslateTransform(sPadX - 1, iHt / 2 - 1)
         objgx.ScaleTransform(1, -1)
 
@@ -251,24 +245,16 @@ Partial Public Class FMOSCL
             objgx.DrawLine(P, sxd(m - 1, 0), syd(m - 1, 0), sxd(m, 0), syd(m, 0))
         Next
         P.Dispose()
-        Pfig.Dispose()
-        Psub.Dispose()
         objgx.Dispose()
 
         Return objBMPF
     End Function
     Public Function WriteFig3(ByVal objBMPF As Bitmap, ByVal sPadX As Single, ByVal sPadY As Single, ByVal sScl As Single, ByVal xRange As Single, ByVal yRange As Single, ByVal xpc As Single, ByVal ypc As Single, ByVal sngd0 As Single, ByVal sngDat(,) As Single, ByVal objCol As Color) As Bitmap
-        Dim P, Psub, Pfig As Pen
+        Dim P As Pen
         Dim objgx As Graphics = Graphics.FromImage(objBMPF)
-        Dim iWd As Single = objBMPF.Width
         Dim iHt As Single = objBMPF.Height
-        Dim sRWd As Single = iWd - sPadX * 2
-        Dim sRHt As Single = iHt - sPadY * 2
         Dim i, j As Int32
-        Dim s1Div As Single = 1
 
-        Pfig = New Pen(Color.White, 1.5F)
-        Psub = New Pen(Color.White, 0.5F)
         objgx.TranslateTransform(sPadX - 1, iHt / 2 - 1)
         objgx.ScaleTransform(1, -1)
 
@@ -298,8 +284,6 @@ Partial Public Class FMOSCL
             objgx.DrawLine(P, sxd(m - 1, 0), syd(m - 1, 0), sxd(m, 0), syd(m, 0))
         Next
         P.Dispose()
-        Pfig.Dispose()
-        Psub.Dispose()
         objgx.Dispose()
 
         Return objBMPF
@@ -307,17 +291,12 @@ Partial Public Class FMOSCL
 
     Function rmProto(ByVal objBMPF As Bitmap, ByVal sPadX As Single, ByVal sPadY As Single) As Bitmap
         Dim objBrush As Brush
-        Dim P, Psub As Pen
         Dim objgx As Graphics = Graphics.FromImage(objBMPF)
         Dim iWd As Single = objBMPF.Width
         Dim iHt As Single = objBMPF.Height
         Dim sRWd As Single = iWd - sPadX * 2
         Dim sRHt As Single = iHt - sPadY * 2
-        Dim i, j As Int32
-        Dim s1Div As Single = 1
 
-        P = New Pen(Color.White, 1.5F)
-        Psub = New Pen(Color.White, 0.5F)
         objgx.TranslateTransform(sPadX - 1, iHt / 2 - 1)
         objgx.ScaleTransform(1, -1)
 
@@ -352,8 +331,6 @@ Partial Public Class FMOSCL
         points(3) = New Point(-sPadX + 1, -sRHt / 2 - 1)
         objgx.FillPolygon(objBrush, points)
         objBrush.Dispose()
-        P.Dispose()
-        Psub.Dispose()
 
         objgx.Dispose()
 
@@ -361,24 +338,16 @@ Partial Public Class FMOSCL
     End Function
 
     Public Function WriteCursor(ByVal objBMPF As Bitmap, ByVal sPadX As Single, ByVal sPadY As Single, ByVal sScl As Single, ByVal xpc As Single, ByVal ypc As Single, ByVal objCol As Color) As Bitmap
-        Dim objBrush, objBrush2, objBrush3 As Brush
-        Dim P, Psub As Pen
+        Dim objBrush, objBrush2 As Brush
         Dim objgx As Graphics = Graphics.FromImage(objBMPF)
-        Dim iWd As Single = objBMPF.Width
         Dim iHt As Single = objBMPF.Height
-        Dim sRWd As Single = iWd - sPadX * 2
         Dim sRHt As Single = iHt - sPadY * 2
-        Dim i, j As Int32
-        Dim s1Div As Single = 1
 
-        P = New Pen(Color.White, 1.5F)
-        Psub = New Pen(Color.White, 0.5F)
         objgx.TranslateTransform(sPadX - 1, iHt / 2 - 1)
         objgx.ScaleTransform(1, -1)
 
         objBrush = New SolidBrush(Color.FromArgb(255, 255, 0, 153))
         objBrush2 = New SolidBrush(objCol)
-        objBrush3 = New SolidBrush(Color.FromArgb(255, 0, 0, 0))
         Dim pointst(2) As Point
         ' The triangle sits under the bottom edge and points up at the horizontal offset position.
         pointst(0) = New Point(xpc * sScl / 10, -sRHt / 2)
@@ -397,9 +366,6 @@ Partial Public Class FMOSCL
         objgx.Dispose()
         objBrush.Dispose()
         objBrush2.Dispose()
-        objBrush3.Dispose()
-        P.Dispose()
-        Psub.Dispose()
 
         Return objBMPF
 
@@ -408,17 +374,12 @@ Partial Public Class FMOSCL
 
     Function EraseCursor(ByVal objBMPF As Bitmap, ByVal sPadX As Single, ByVal sPadY As Single) As Bitmap
         Dim objBrush As Brush
-        Dim P, Psub As Pen
         Dim objgx As Graphics = Graphics.FromImage(objBMPF)
         Dim iWd As Single = objBMPF.Width
         Dim iHt As Single = objBMPF.Height
         Dim sRWd As Single = iWd - sPadX * 2
         Dim sRHt As Single = iHt - sPadY * 2
-        Dim i, j As Int32
-        Dim s1Div As Single = 1
 
-        P = New Pen(Color.White, 1.5F)
-        Psub = New Pen(Color.White, 0.5F)
         objgx.TranslateTransform(sPadX - 1, iHt / 2 - 1)
         objgx.ScaleTransform(1, -1)
 
@@ -441,8 +402,6 @@ Partial Public Class FMOSCL
 
         objgx.Dispose()
         objBrush.Dispose()
-        P.Dispose()
-        Psub.Dispose()
 
         Return objBMPF
 
@@ -456,8 +415,6 @@ Partial Public Class FMOSCL
         Dim iHt As Single = objBMPF.Height
         Dim sRWd As Single = iWd - sPadX * 2
         Dim sRHt As Single = iHt - sPadY * 2
-        Dim i, j As Int32
-        Dim s1Div As Single = 1
         Dim rec As Rectangle
         Dim fo As Font
         Dim brush As SolidBrush
@@ -491,19 +448,12 @@ Partial Public Class FMOSCL
     End Function
 
     Public Function WriteInfXV(ByVal objBMPF As Bitmap, ByVal sPadX As Single, ByVal sPadY As Single, ByVal intCH As Int32, ByVal sngd0 As Single, ByVal col As Color) As Bitmap
-        Dim P As Pen
         Dim objgx As Graphics = Graphics.FromImage(objBMPF)
-        Dim iWd As Single = objBMPF.Width
         Dim iHt As Single = objBMPF.Height
-        Dim sRWd As Single = iWd - sPadX * 2
         Dim sRHt As Single = iHt - sPadY * 2
-        Dim i, j As Int32
-        Dim s1Div As Single = 1
-        Dim rec As Rectangle
         Dim fo As Font
         Dim brush As SolidBrush
 
-        P = New Pen(col, 1.5F)
         objgx.TranslateTransform(sPadX - 1, sPadY - 1)
         objgx.ScaleTransform(1, 1)
         ' t0 is written just below the fourth channel box, which is where (sRHt/2 - 20) puts it.
@@ -513,7 +463,6 @@ Partial Public Class FMOSCL
         brush = New SolidBrush(col)
         objgx.DrawString("t0=" & sngd0 & "s", fo, brush, 0, 2)
 
-        P.Dispose()
         objgx.Dispose()
         brush.Dispose()
         fo.Dispose()
@@ -524,12 +473,9 @@ Partial Public Class FMOSCL
 
     Public Function WriteInfMD(ByVal objBMPF As Bitmap, ByVal sPadX As Single, ByVal sPadY As Single, ByVal iCnts As Int32, ByVal smdat(,) As Single, ByVal col() As Color) As Bitmap
         Dim objgx As Graphics = Graphics.FromImage(objBMPF)
-        Dim iWd As Single = objBMPF.Width
         Dim iHt As Single = objBMPF.Height
-        Dim sRWd As Single = iWd - sPadX * 2
         Dim sRHt As Single = iHt - sPadY * 2
-        Dim i, j As Int32
-        Dim s1Div As Single = 1
+        Dim i As Int32
 
         objgx.TranslateTransform(sPadX - 1, sPadY - 1)
         objgx.ScaleTransform(1, 1)

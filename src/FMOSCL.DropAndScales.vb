@@ -11,13 +11,11 @@ Partial Public Class FMOSCL
     ''' </summary>
     Public Function EraseInfo(ByVal objBMPF As Bitmap, ByVal sPadX As Single, ByVal sPadY As Single) As Bitmap
         Dim obj			As System.Drawing.Graphics
-        Dim objPen		As System.Drawing.Pen
         Dim objBrush	As System.Drawing.Brush
         Dim sWidth		As Single
         Dim sHeight		As Single
         Dim sHor		As Single
         Dim sVer		As Single
-        Dim sThick		As Single
 
         ' Graphics.FromImage throws on a null bitmap, so objInfBMP must already exist before any
         ' slider handler runs.
@@ -26,7 +24,6 @@ Partial Public Class FMOSCL
         sHeight = objBMPF.Height
         sHor = sWidth - sPadX * 2
         sVer = sHeight - sPadY * 2
-        sThick = 1
         obj.TranslateTransform(sPadX - 1, sPadY - 1)
         obj.ScaleTransform(1, 1)
 
@@ -55,20 +52,17 @@ Partial Public Class FMOSCL
     ''' </summary>
     Public Function EraseInfXV(ByVal objBMPF As Bitmap, ByVal sPadX As Single, ByVal sPadY As Single) As Bitmap
         Dim obj			As System.Drawing.Graphics
-        Dim objPen		As System.Drawing.Pen
         Dim objBrush	As System.Drawing.Brush
         Dim sWidth		As Single
         Dim sHeight		As Single
         Dim sHor		As Single
         Dim sVer		As Single
-        Dim sThick		As Single
 
         obj = Graphics.FromImage(objBMPF)
         sWidth = objBMPF.Width
         sHeight = objBMPF.Height
         sHor = sWidth - sPadX * 2
         sVer = sHeight - sPadY * 2
-        sThick = 1
 
         obj.TranslateTransform(sPadX - 1, sPadY - 1)
         obj.ScaleTransform(1, 1)
@@ -94,20 +88,17 @@ Partial Public Class FMOSCL
     ''' </summary>
     Public Function EraseInfMD(ByVal objBMPF As Bitmap, ByVal sPadX As Single, ByVal sPadY As Single) As Bitmap
         Dim obj			As System.Drawing.Graphics
-        Dim objPen		As System.Drawing.Pen
         Dim objBrush	As System.Drawing.Brush
         Dim sWidth		As Single
         Dim sHeight		As Single
         Dim sHor		As Single
         Dim sVer		As Single
-        Dim sThick		As Single
 
         obj = Graphics.FromImage(objBMPF)
         sWidth = objBMPF.Width
         sHeight = objBMPF.Height
         sHor = sWidth - sPadX * 2
         sVer = sHeight - sPadY * 2
-        sThick = 1
 
         obj.TranslateTransform(sPadX - 1, sPadY - 1)
         obj.ScaleTransform(1, 1)
@@ -140,7 +131,6 @@ Partial Public Class FMOSCL
 
     Private Sub cmbListFile4_DragDrop(sender As System.Object, e As System.Windows.Forms.DragEventArgs) Handles cmbListFile4.DragDrop
         chkCH4.Checked = True
-        Dim s As String
         Dim i As Integer
 
         Dim ss() As String
@@ -175,7 +165,6 @@ Partial Public Class FMOSCL
 
     Private Sub cmbListFile3_DragDrop(sender As System.Object, e As System.Windows.Forms.DragEventArgs) Handles cmbListFile3.DragDrop
         chkCH3.Checked = True
-        Dim s As String
         Dim i As Integer
 
         Dim ss() As String
@@ -201,7 +190,6 @@ Partial Public Class FMOSCL
 
     Private Sub cmbListFile2_DragDrop(sender As System.Object, e As System.Windows.Forms.DragEventArgs) Handles cmbListFile2.DragDrop
         chkCH2.Checked = True
-        Dim s As String
         Dim i As Integer
 
         Dim ss() As String
@@ -228,7 +216,6 @@ Partial Public Class FMOSCL
 
     Private Sub cmbListFile_DragDrop(sender As System.Object, e As System.Windows.Forms.DragEventArgs) Handles cmbListFile1.DragDrop
         chkCH1.Checked = True
-        Dim s As String
         Dim i As Integer
 
         Dim ss() As String

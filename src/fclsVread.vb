@@ -278,8 +278,6 @@ Public Class fclsVread
         Dim sngGW, sngGH As Single 'グラフォームの大きさ
         sngGW = sngX - sPadX * 2
         sngGH = sngY - sPadY * 2
-        Dim s1Sp As Single
-        s1Sp = 1
         '---現在の座標系を変換
         objTmp.TranslateTransform(sPadX - 1, sPadY - 1)
         objTmp.ScaleTransform(1, 1) '大きさ1/1
@@ -319,8 +317,6 @@ Public Class fclsVread
         Dim sngGW, sngGH As Single 'グラフォームの大きさ
         sngGW = sngX - sPadX * 2
         sngGH = sngY - sPadY * 2
-        Dim s1Sp As Single
-        s1Sp = 1
 
         '---現在の座標系を変換
         objTmp.TranslateTransform(sPadX - 1, sngY / 2 - 1)
@@ -355,8 +351,6 @@ Public Class fclsVread
         Dim sngGW, sngGH As Single 'グラフォームの大きさ
         sngGW = sngX - sPadX * 2
         sngGH = sngY - sPadY * 2
-        Dim s1Sp As Single
-        s1Sp = 1
 
         '---座標系を変換
         objTmp.TranslateTransform(sPadX - 1, sPadY - 1)
@@ -364,17 +358,15 @@ Public Class fclsVread
         ' Records go in the lower half of the frame, each a quarter of that half tall. Example:
         ' sngGH 400 puts record 3 at 200 + 50 * 2 = 300 below the top.
         objTmp.TranslateTransform(0, sngGH / 2)                  '下に変換する
-        Dim imr As Int32
-        imr = iCnt
-        objTmp.TranslateTransform(0, sngGH / 2 / 4 * (imr - 1))  'imr-1個のレコード分だけ下に
+        objTmp.TranslateTransform(0, sngGH / 2 / 4 * (iCnt - 1))  'iCnt-1個のレコード分だけ下に
         Dim objFont As Drawing.Font
         Dim objBrush As SolidBrush
         objFont = New Drawing.Font("Arial", 8)
         ' The channel number in column 1 picks the colour, so channel 1 takes col(0).
-        objBrush = New SolidBrush(col(smdat(imr, 1) - 1))
-        objTmp.DrawString("CH" & CInt(smdat(imr, 1)) & "  No." & CInt(smdat(imr, 2)), objFont, objBrush, 0, 2)
-        objTmp.DrawString("t=" & smdat(imr, 3) & "s", objFont, objBrush, 0, 17)
-        objTmp.DrawString("V=" & smdat(imr, 4) & "V", objFont, objBrush, 0, 32)
+        objBrush = New SolidBrush(col(smdat(iCnt, 1) - 1))
+        objTmp.DrawString("CH" & CInt(smdat(iCnt, 1)) & "  No." & CInt(smdat(iCnt, 2)), objFont, objBrush, 0, 2)
+        objTmp.DrawString("t=" & smdat(iCnt, 3) & "s", objFont, objBrush, 0, 17)
+        objTmp.DrawString("V=" & smdat(iCnt, 4) & "V", objFont, objBrush, 0, 32)
 
         objBrush.Dispose()
         objFont.Dispose()
@@ -393,8 +385,6 @@ Public Class fclsVread
         Dim sngGW, sngGH As Single 'グラフォームの大きさ
         sngGW = sngX - sPadX * 2
         sngGH = sngY - sPadY * 2
-        Dim s1Sp As Single
-        s1Sp = 1
 
         '---座標系を変換
         objTmp.TranslateTransform(sPadX - 1, sPadY - 1)
@@ -517,12 +507,11 @@ Public Class fclsVread
             trkDposit.Minimum = ispt(ich)
             trkDposit.Maximum = iept(ich)
             trkDposit.Value = idpt(ich)
-            Dim sdat1(,) As Single = sngCH1
             Dim sngYdat, sngXdat As Single
             sngYdat = 0
             sngXdat = 0
-            sngYdat = sdat1(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-            sngXdat = (sdat1(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+            sngYdat = sngCH1(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
+            sngXdat = (sngCH1(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
             '読み取りポイントを表示
             Dim objVr As System.Drawing.Bitmap
             objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
@@ -534,7 +523,7 @@ Public Class fclsVread
                 FMOSCL.objTranFig = objVrBMP
             End If
 
-            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat1(idpt(ich), 1), sdat1(idpt(ich), 2), imCnts, colc(ich - 1))
+            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sngCH1(idpt(ich), 1), sngCH1(idpt(ich), 2), imCnts, colc(ich - 1))
             picVread.Image = objVr
         End If
     End Sub
@@ -559,12 +548,11 @@ Public Class fclsVread
             trkDposit.Minimum = ispt(ich)
             trkDposit.Maximum = iept(ich)
             trkDposit.Value = idpt(ich)
-            Dim sdat2(,) As Single = sngCH2
             Dim sngYdat, sngXdat As Single
             sngYdat = 0
             sngXdat = 0
-            sngYdat = sdat2(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-            sngXdat = (sdat2(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+            sngYdat = sngCH2(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
+            sngXdat = (sngCH2(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
             '読み取りポイントを表示
             Dim objVr As System.Drawing.Bitmap
             objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
@@ -576,7 +564,7 @@ Public Class fclsVread
                 FMOSCL.objTranFig = objVrBMP
             End If
 
-            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat2(idpt(ich), 1), sdat2(idpt(ich), 2), imCnts, colc(ich - 1))
+            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sngCH2(idpt(ich), 1), sngCH2(idpt(ich), 2), imCnts, colc(ich - 1))
             picVread.Image = objVr
         End If
     End Sub
@@ -601,12 +589,11 @@ Public Class fclsVread
             trkDposit.Minimum = ispt(ich)
             trkDposit.Maximum = iept(ich)
             trkDposit.Value = idpt(ich)
-            Dim sdat3(,) As Single = sngCH3
             Dim sngYdat, sngXdat As Single
             sngYdat = 0
             sngXdat = 0
-            sngYdat = sdat3(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-            sngXdat = (sdat3(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+            sngYdat = sngCH3(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
+            sngXdat = (sngCH3(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
             '読み取りポイントを表示
             Dim objVr As System.Drawing.Bitmap
             objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
@@ -618,7 +605,7 @@ Public Class fclsVread
                 FMOSCL.objTranFig = objVrBMP
             End If
 
-            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat3(idpt(ich), 1), sdat3(idpt(ich), 2), imCnts, colc(ich - 1))
+            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sngCH3(idpt(ich), 1), sngCH3(idpt(ich), 2), imCnts, colc(ich - 1))
             picVread.Image = objVr
         End If
     End Sub
@@ -643,12 +630,11 @@ Public Class fclsVread
             trkDposit.Minimum = ispt(ich)
             trkDposit.Maximum = iept(ich)
             trkDposit.Value = idpt(ich)
-            Dim sdat4(,) As Single = sngCH4
             Dim sngYdat, sngXdat As Single
             sngYdat = 0
             sngXdat = 0
-            sngYdat = sdat4(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-            sngXdat = (sdat4(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+            sngYdat = sngCH4(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
+            sngXdat = (sngCH4(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
             '読み取りポイントを表示
             Dim objVr As System.Drawing.Bitmap
             objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
@@ -660,7 +646,7 @@ Public Class fclsVread
                 FMOSCL.objTranFig = objVrBMP
             End If
 
-            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sdat4(idpt(ich), 1), sdat4(idpt(ich), 2), imCnts, colc(ich - 1))
+            objVr = WriteValue(objVr, 10, 5, ich, idpt(ich), sngCH4(idpt(ich), 1), sngCH4(idpt(ich), 2), imCnts, colc(ich - 1))
             picVread.Image = objVr
         End If
     End Sub
