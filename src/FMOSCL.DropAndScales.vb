@@ -251,12 +251,12 @@ Partial Public Class FMOSCL
             objBMP = WriteFrame(objBMP, Data.PadX, Data.PadY, Data.sXsubsl, Data.sYsubsl, Data.s1div)
         End If
 
-        ' X stays 0 when no option button is checked, and sd0(0) is then passed for every channel.
-        Dim X	As Integer
-        If optCH1.Checked Then X = 1
-        If optCH2.Checked Then X = 2
-        If optCH3.Checked Then X = 3
-        If optCH4.Checked Then X = 4
+        ' TargetCh stays 0 when no option button is checked, and sd0(0) is then passed for every channel.
+        Dim TargetCh	As Integer
+        If optCH1.Checked Then TargetCh = 1
+        If optCH2.Checked Then TargetCh = 2
+        If optCH3.Checked Then TargetCh = 3
+        If optCH4.Checked Then TargetCh = 4
 
         ' With Option Strict Off this compares late-bound, and a missing selection counts as an
         ' empty string. So a checked channel with no file gets no waveform but still gets its
@@ -264,19 +264,19 @@ Partial Public Class FMOSCL
         If chkCH1.Checked And cmbListFile1.SelectedItem <> "" Then
             ' Channel numbers 1..4 index intVdiv, sgl0py and sd0, while the colour arrays col and
             ' colc are indexed 0..3.
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(1)), Data.sgl0px, Data.sgl0py(1), Data.sd0(X), Data.sngCH1, Data.col(0))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(1)), Data.sgl0px, Data.sgl0py(1), Data.sd0(TargetCh), Data.sngCH1, Data.col(0))
 
         End If
         If chkCH2.Checked And cmbListFile2.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(2)), Data.sgl0px, Data.sgl0py(2), Data.sd0(X), Data.sngCH2, Data.col(1))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(2)), Data.sgl0px, Data.sgl0py(2), Data.sd0(TargetCh), Data.sngCH2, Data.col(1))
 
         End If
         If chkCH3.Checked And cmbListFile3.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(3)), Data.sgl0px, Data.sgl0py(3), Data.sd0(X), Data.sngCH3, Data.col(2))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(3)), Data.sgl0px, Data.sgl0py(3), Data.sd0(TargetCh), Data.sngCH3, Data.col(2))
 
         End If
         If chkCH4.Checked And cmbListFile4.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(4)), Data.sgl0px, Data.sgl0py(4), Data.sd0(X), Data.sngCH4, Data.col(3))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(4)), Data.sgl0px, Data.sgl0py(4), Data.sd0(TargetCh), Data.sngCH4, Data.col(3))
 
         End If
 
@@ -332,28 +332,28 @@ Partial Public Class FMOSCL
             objBMP = New Bitmap(picBox.Width, picBox.Height)
             objBMP = WriteFrame(objBMP, Data.PadX, Data.PadY, Data.sXsubsl, Data.sYsubsl, Data.s1div)
         End If
-        Dim X	As Integer
+        Dim TargetCh	As Integer
         If optCH1.Checked Then
             ' strVDiv and VoltDiv are both indexed by trkVolt values, so they must cover the
             ' slider's whole range.
             Data.intVdiv(1) = trkVolt.Value
             lblVdiv.Text = Data.strVDiv(trkVolt.Value)
-            X = 1
+            TargetCh = 1
         End If
         If optCH2.Checked Then
             Data.intVdiv(2) = trkVolt.Value
             lblVdiv.Text = Data.strVDiv(trkVolt.Value)
-            X = 2
+            TargetCh = 2
         End If
         If optCH3.Checked Then
             Data.intVdiv(3) = trkVolt.Value
             lblVdiv.Text = Data.strVDiv(trkVolt.Value)
-            X = 3
+            TargetCh = 3
         End If
         If optCH4.Checked Then
             Data.intVdiv(4) = trkVolt.Value
             lblVdiv.Text = Data.strVDiv(trkVolt.Value)
-            X = 4
+            TargetCh = 4
         End If
 
         ' The info lines are written here and again after the cursors. Both writes use the same
@@ -376,19 +376,19 @@ Partial Public Class FMOSCL
 
         End If
         If chkCH1.Checked And cmbListFile1.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(1)), Data.sgl0px, Data.sgl0py(1), Data.sd0(X), Data.sngCH1, Data.col(0))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(1)), Data.sgl0px, Data.sgl0py(1), Data.sd0(TargetCh), Data.sngCH1, Data.col(0))
 
         End If
         If chkCH2.Checked And cmbListFile2.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(2)), Data.sgl0px, Data.sgl0py(2), Data.sd0(X), Data.sngCH2, Data.col(1))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(2)), Data.sgl0px, Data.sgl0py(2), Data.sd0(TargetCh), Data.sngCH2, Data.col(1))
 
         End If
         If chkCH3.Checked And cmbListFile3.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(3)), Data.sgl0px, Data.sgl0py(3), Data.sd0(X), Data.sngCH3, Data.col(2))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(3)), Data.sgl0px, Data.sgl0py(3), Data.sd0(TargetCh), Data.sngCH3, Data.col(2))
 
         End If
         If chkCH4.Checked And cmbListFile4.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(4)), Data.sgl0px, Data.sgl0py(4), Data.sd0(X), Data.sngCH4, Data.col(3))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(4)), Data.sgl0px, Data.sgl0py(4), Data.sd0(TargetCh), Data.sngCH4, Data.col(3))
 
         End If
 
@@ -441,42 +441,42 @@ Partial Public Class FMOSCL
             objBMP = New Bitmap(picBox.Width, picBox.Height)
             objBMP = WriteFrame(objBMP, Data.PadX, Data.PadY, Data.sXsubsl, Data.sYsubsl, Data.s1div)
         End If
-        Dim X	As Integer
+        Dim TargetCh	As Integer
         ' This cursor uses the raw trk0py value rather than sgl0py, and it is drawn before the
         ' waveforms, so they can cover it.
         If optCH1.Checked Then
             objBMP = WriteCursor(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.sgl0px, trk0py.Value, Data.colc(0))
-            X = 1
+            TargetCh = 1
         End If
         If optCH2.Checked Then
             objBMP = WriteCursor(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.sgl0px, trk0py.Value, Data.colc(1))
-            X = 2
+            TargetCh = 2
         End If
         If optCH3.Checked Then
             objBMP = WriteCursor(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.sgl0px, trk0py.Value, Data.colc(2))
-            X = 3
+            TargetCh = 3
         End If
         If optCH4.Checked Then
             objBMP = WriteCursor(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.sgl0px, trk0py.Value, Data.colc(3))
-            X = 4
+            TargetCh = 4
         End If
         If chkCH1.Checked And cmbListFile1.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(1)), Data.sgl0px, Data.sgl0py(1), Data.sd0(X), Data.sngCH1, Data.col(0))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(1)), Data.sgl0px, Data.sgl0py(1), Data.sd0(TargetCh), Data.sngCH1, Data.col(0))
 
         End If
 
         If chkCH2.Checked And cmbListFile2.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(2)), Data.sgl0px, Data.sgl0py(2), Data.sd0(X), Data.sngCH2, Data.col(1))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(2)), Data.sgl0px, Data.sgl0py(2), Data.sd0(TargetCh), Data.sngCH2, Data.col(1))
 
         End If
 
         If chkCH3.Checked And cmbListFile3.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(3)), Data.sgl0px, Data.sgl0py(3), Data.sd0(X), Data.sngCH3, Data.col(2))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(3)), Data.sgl0px, Data.sgl0py(3), Data.sd0(TargetCh), Data.sngCH3, Data.col(2))
 
         End If
 
         If chkCH4.Checked And cmbListFile4.SelectedItem <> "" Then
-            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(4)), Data.sgl0px, Data.sgl0py(4), Data.sd0(X), Data.sngCH4, Data.col(3))
+            objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), Data.VoltDiv(Data.intVdiv(4)), Data.sgl0px, Data.sgl0py(4), Data.sd0(TargetCh), Data.sngCH4, Data.col(3))
 
         End If
 

@@ -30,7 +30,7 @@ Partial Public Class FMOSCL
         imax(i) = sngCH2.GetUpperBound(0)
 
         'find the center of X point
-        Dim dInd As Integer
+        Dim TargetCh As Integer
         Dim dTp0 As Single
         ' The crossing is the row whose column q value is closest to zero. Because the test is <=,
         ' a tie goes to the later row. For example, with values 0.4, -0.1, 0.1, 0.3 in rows 1 to
@@ -51,18 +51,18 @@ Partial Public Class FMOSCL
         sd0(i) = sngCH2(i0pt(i), q) 'store it
 
         ' If several of these were checked, the last matching test would win. If none is checked,
-        ' dInd stays 0 and sd0(0) is used.
+        ' TargetCh stays 0 and sd0(0) is used.
         If optCH1.Checked Then
-            dInd = 1
+            TargetCh = 1
         End If
         If optCH2.Checked Then
-            dInd = 2
+            TargetCh = 2
         End If
         If optCH3.Checked Then
-            dInd = 3
+            TargetCh = 3
         End If
         If optCH4.Checked Then
-            dInd = 4
+            TargetCh = 4
         End If
 
         '*** move the proto to the center together if the box is checked
@@ -79,19 +79,19 @@ Partial Public Class FMOSCL
 
         If chkCH1.Checked = True And cmbListFile1.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(1)), _
-                               sgl0px, sgl0py(1), sd0(dInd), sngCH1, col(0))
+                               sgl0px, sgl0py(1), sd0(TargetCh), sngCH1, col(0))
         End If
         If chkCH2.Checked = True And cmbListFile2.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(2)), _
-                               sgl0px, sgl0py(2), sd0(dInd), sngCH2, col(1))
+                               sgl0px, sgl0py(2), sd0(TargetCh), sngCH2, col(1))
         End If
         If chkCH3.Checked = True And cmbListFile3.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(3)), _
-                               sgl0px, sgl0py(3), sd0(dInd), sngCH3, col(2))
+                               sgl0px, sgl0py(3), sd0(TargetCh), sngCH3, col(2))
         End If
         If chkCH4.Checked = True And cmbListFile4.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(4)), _
-                               sgl0px, sgl0py(4), sd0(dInd), sngCH4, col(3))
+                               sgl0px, sgl0py(4), sd0(TargetCh), sngCH4, col(3))
         End If
 
         ' rmProto runs only after at least one trace has been drawn, and before the cursors, so it
@@ -153,7 +153,7 @@ Partial Public Class FMOSCL
         imax(i) = sngCH3.GetUpperBound(0)
 
         'find the center of X point
-        Dim dInd As Integer
+        Dim TargetCh As Integer
         Dim dTp0 As Single
         dTp0 = Math.Abs(sngCH3(imin(i), q))
         it0(i) = imin(i)
@@ -171,16 +171,16 @@ Partial Public Class FMOSCL
         sd0(i) = sngCH3(i0pt(i), q) 'store it
 
         If optCH1.Checked Then
-            dInd = 1
+            TargetCh = 1
         End If
         If optCH2.Checked Then
-            dInd = 2
+            TargetCh = 2
         End If
         If optCH3.Checked Then
-            dInd = 3
+            TargetCh = 3
         End If
         If optCH4.Checked Then
-            dInd = 4
+            TargetCh = 4
         End If
 
         '*** move the proto to the center together if the box is checked
@@ -195,19 +195,19 @@ Partial Public Class FMOSCL
 
         If chkCH1.Checked = True And cmbListFile1.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(1)), _
-                               sgl0px, sgl0py(1), sd0(dInd), sngCH1, col(0))
+                               sgl0px, sgl0py(1), sd0(TargetCh), sngCH1, col(0))
         End If
         If chkCH2.Checked = True And cmbListFile2.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(2)), _
-                               sgl0px, sgl0py(2), sd0(dInd), sngCH2, col(1))
+                               sgl0px, sgl0py(2), sd0(TargetCh), sngCH2, col(1))
         End If
         If chkCH3.Checked = True And cmbListFile3.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(3)), _
-                               sgl0px, sgl0py(3), sd0(dInd), sngCH3, col(2))
+                               sgl0px, sgl0py(3), sd0(TargetCh), sngCH3, col(2))
         End If
         If chkCH4.Checked = True And cmbListFile4.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(4)), _
-                               sgl0px, sgl0py(4), sd0(dInd), sngCH4, col(3))
+                               sgl0px, sgl0py(4), sd0(TargetCh), sngCH4, col(3))
         End If
         '*** finish
         If chkCH1.Checked = True Or chkCH2.Checked = True Or chkCH3.Checked = True Or chkCH4.Checked = True Then
@@ -266,7 +266,7 @@ Partial Public Class FMOSCL
         imax(i) = sngCH4.GetUpperBound(0)
 
         'find the center of X point
-        Dim dInd As Integer
+        Dim TargetCh As Integer
         Dim dTp0 As Single
         dTp0 = Math.Abs(sngCH4(imin(i), q))
         it0(i) = imin(i)
@@ -284,16 +284,16 @@ Partial Public Class FMOSCL
         sd0(i) = sngCH4(i0pt(i), q) 'store it
 
         If optCH1.Checked Then
-            dInd = 1
+            TargetCh = 1
         End If
         If optCH2.Checked Then
-            dInd = 2
+            TargetCh = 2
         End If
         If optCH3.Checked Then
-            dInd = 3
+            TargetCh = 3
         End If
         If optCH4.Checked Then
-            dInd = 4
+            TargetCh = 4
         End If
 
         '*** move the proto to the center together if the box is checked
@@ -308,19 +308,19 @@ Partial Public Class FMOSCL
 
         If chkCH1.Checked = True And cmbListFile1.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(1)), _
-                               sgl0px, sgl0py(1), sd0(dInd), sngCH1, col(0))
+                               sgl0px, sgl0py(1), sd0(TargetCh), sngCH1, col(0))
         End If
         If chkCH2.Checked = True And cmbListFile2.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(2)), _
-                               sgl0px, sgl0py(2), sd0(dInd), sngCH2, col(1))
+                               sgl0px, sgl0py(2), sd0(TargetCh), sngCH2, col(1))
         End If
         If chkCH3.Checked = True And cmbListFile3.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(3)), _
-                               sgl0px, sgl0py(3), sd0(dInd), sngCH3, col(2))
+                               sgl0px, sgl0py(3), sd0(TargetCh), sngCH3, col(2))
         End If
         If chkCH4.Checked = True And cmbListFile4.SelectedItem <> "" Then
             objBMP = WriteFig3(objBMP, PadX, PadY, s1div, TimeDiv(intTdiv), VoltDiv(intVdiv(4)), _
-                               sgl0px, sgl0py(4), sd0(dInd), sngCH4, col(3))
+                               sgl0px, sgl0py(4), sd0(TargetCh), sngCH4, col(3))
         End If
         '*** finish
         If chkCH1.Checked = True Or chkCH2.Checked = True Or chkCH3.Checked = True Or chkCH4.Checked = True Then

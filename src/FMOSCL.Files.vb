@@ -17,49 +17,49 @@ Partial Public Class FMOSCL
         objBMP = New Bitmap(picBox.Width, picBox.Height)        'prepare instance of objBMP = picturebox
         objBMP = WriteFrame(objBMP, Data.PadX, Data.PadY, Data.sXsubsl, Data.sYsubsl, Data.s1div)  'write frame
         'display waveform***********************************************
-        Dim lcnt As Integer
-        ' lcnt is the channel picked by the option buttons. It stays 0 if none is checked.
-        If optCH1.Checked Then : lcnt = 1 : End If
-        If optCH2.Checked Then : lcnt = 2 : End If
-        If optCH3.Checked Then : lcnt = 3 : End If
-        If optCH4.Checked Then : lcnt = 4 : End If
+        Dim TargetCh As Integer
+        ' TargetCh is the channel picked by the option buttons. It stays 0 if none is checked.
+        If optCH1.Checked Then : TargetCh = 1 : End If
+        If optCH2.Checked Then : TargetCh = 2 : End If
+        If optCH3.Checked Then : TargetCh = 3 : End If
+        If optCH4.Checked Then : TargetCh = 4 : End If
 
         ' With no selection, SelectedItem is Nothing, which VB compares as equal to "", so a
         ' channel without a file draws no trace. And evaluates both sides, unlike AndAlso.
         If chkCH1.Checked And (cmbListFile1.SelectedItem <> "") Then
-            ' Every trace is drawn against sd0(lcnt), the zero reference of the option-selected
+            ' Every trace is drawn against sd0(TargetCh), the zero reference of the option-selected
             ' channel, not against its own channel's reference.
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                       Data.VoltDiv(Data.intVdiv(1)), Data.sgl0px, Data.sgl0py(1), _
-                       Data.sd0(lcnt), Data.sngCH1, Data.col(0))
+                       Data.sd0(TargetCh), Data.sngCH1, Data.col(0))
             If chkXmove.Checked Then
-                ' This readout always uses lcnt, so each shown channel redraws the same
+                ' This readout always uses TargetCh, so each shown channel redraws the same
                 ' selected-channel reference rather than its own.
-                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, lcnt, Data.sd0(lcnt), Data.colc(lcnt - 1))
+                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, TargetCh, Data.sd0(TargetCh), Data.colc(TargetCh - 1))
             End If
         End If
         If chkCH2.Checked And (cmbListFile2.SelectedItem <> "") Then
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                        Data.VoltDiv(Data.intVdiv(2)), Data.sgl0px, Data.sgl0py(2), _
-                       Data.sd0(lcnt), Data.sngCH2, Data.col(1))
+                       Data.sd0(TargetCh), Data.sngCH2, Data.col(1))
             If chkXmove.Checked Then
-                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, lcnt, Data.sd0(lcnt), Data.colc(lcnt - 1))
+                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, TargetCh, Data.sd0(TargetCh), Data.colc(TargetCh - 1))
             End If
         End If
         If chkCH3.Checked And (cmbListFile3.SelectedItem <> "") Then
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                        Data.VoltDiv(Data.intVdiv(3)), Data.sgl0px, Data.sgl0py(3), _
-                       Data.sd0(lcnt), Data.sngCH3, Data.col(2))
+                       Data.sd0(TargetCh), Data.sngCH3, Data.col(2))
             If chkXmove.Checked Then
-                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, lcnt, Data.sd0(lcnt), Data.colc(lcnt - 1))
+                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, TargetCh, Data.sd0(TargetCh), Data.colc(TargetCh - 1))
             End If
         End If
         If chkCH4.Checked And (cmbListFile4.SelectedItem <> "") Then
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                        Data.VoltDiv(Data.intVdiv(4)), Data.sgl0px, Data.sgl0py(4), _
-                       Data.sd0(lcnt), Data.sngCH4, Data.col(3))
+                       Data.sd0(TargetCh), Data.sngCH4, Data.col(3))
             If chkXmove.Checked Then
-                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, lcnt, Data.sd0(lcnt), Data.colc(lcnt - 1))
+                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, TargetCh, Data.sd0(TargetCh), Data.colc(TargetCh - 1))
             End If
         End If
         'remove prototype
@@ -103,42 +103,42 @@ Partial Public Class FMOSCL
         objBMP = New Bitmap(picBox.Width, picBox.Height)        'prepare instance of objBMP = picturebox
         objBMP = WriteFrame(objBMP, Data.PadX, Data.PadY, Data.sXsubsl, Data.sYsubsl, Data.s1div)  'write frame
         'display waveform***********************************************
-        Dim lcnt As Integer
-        If optCH1.Checked Then : lcnt = 1 : End If
-        If optCH2.Checked Then : lcnt = 2 : End If
-        If optCH3.Checked Then : lcnt = 3 : End If
-        If optCH4.Checked Then : lcnt = 4 : End If
+        Dim TargetCh As Integer
+        If optCH1.Checked Then : TargetCh = 1 : End If
+        If optCH2.Checked Then : TargetCh = 2 : End If
+        If optCH3.Checked Then : TargetCh = 3 : End If
+        If optCH4.Checked Then : TargetCh = 4 : End If
 
         If chkCH1.Checked And (cmbListFile1.SelectedItem <> "") Then
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                       Data.VoltDiv(Data.intVdiv(1)), Data.sgl0px, Data.sgl0py(1), _
-                       Data.sd0(lcnt), Data.sngCH1, Data.col(0))
+                       Data.sd0(TargetCh), Data.sngCH1, Data.col(0))
             If chkXmove.Checked Then
-                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, lcnt, Data.sd0(lcnt), Data.colc(lcnt - 1))
+                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, TargetCh, Data.sd0(TargetCh), Data.colc(TargetCh - 1))
             End If
         End If
         If chkCH2.Checked And (cmbListFile2.SelectedItem <> "") Then
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                        Data.VoltDiv(Data.intVdiv(2)), Data.sgl0px, Data.sgl0py(2), _
-                       Data.sd0(lcnt), Data.sngCH2, Data.col(1))
+                       Data.sd0(TargetCh), Data.sngCH2, Data.col(1))
             If chkXmove.Checked Then
-                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, lcnt, Data.sd0(lcnt), Data.colc(lcnt - 1))
+                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, TargetCh, Data.sd0(TargetCh), Data.colc(TargetCh - 1))
             End If
         End If
         If chkCH3.Checked And (cmbListFile3.SelectedItem <> "") Then
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                        Data.VoltDiv(Data.intVdiv(3)), Data.sgl0px, Data.sgl0py(3), _
-                       Data.sd0(lcnt), Data.sngCH3, Data.col(2))
+                       Data.sd0(TargetCh), Data.sngCH3, Data.col(2))
             If chkXmove.Checked Then
-                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, lcnt, Data.sd0(lcnt), Data.colc(lcnt - 1))
+                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, TargetCh, Data.sd0(TargetCh), Data.colc(TargetCh - 1))
             End If
         End If
         If chkCH4.Checked And (cmbListFile4.SelectedItem <> "") Then
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                        Data.VoltDiv(Data.intVdiv(4)), Data.sgl0px, Data.sgl0py(4), _
-                       Data.sd0(lcnt), Data.sngCH4, Data.col(3))
+                       Data.sd0(TargetCh), Data.sngCH4, Data.col(3))
             If chkXmove.Checked Then
-                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, lcnt, Data.sd0(lcnt), Data.colc(lcnt - 1))
+                objInfBMP = WriteInfXV(objInfBMP, 10, Data.PadY, TargetCh, Data.sd0(TargetCh), Data.colc(TargetCh - 1))
             End If
         End If
         'remove prototype
@@ -273,12 +273,12 @@ Partial Public Class FMOSCL
     Private Sub cmbListFile1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbListFile1.SelectedIndexChanged
 
         ' Index 1 of the per-channel arrays (imin, imax, it0, i0pt, sd0) belongs to channel 1.
-        Dim i0Col As Integer = 0                                    'CHA
+        Dim ich As Integer = 0                                      'CHA
         ' Column 1 of the data array is the one searched for zero and used for the reference
         ' voltage.
-        Dim loop1 As Integer = 0                                    'CHA
-        loop1 = 1
-        i0Col = 1
+        Dim icol As Integer = 0                                     'CHA
+        icol = 1
+        ich = 1
         If cmbListFile1.SelectedItem = "" Then Exit Sub
         Data.sngCH1 = rDat(cmbListFile1.SelectedItem, 0)            'read data to sngCH1
         'initialize**************************************
@@ -286,67 +286,67 @@ Partial Public Class FMOSCL
         objInfBMP = EraseInfo(objInfBMP, 10, Data.PadY)             'read out picturebox of informatioion area cursor erased
         objBMP = New Bitmap(picBox.Width, picBox.Height)            'prepare instance of objBMP = picturebox
         objBMP = WriteFrame(objBMP, Data.PadX, Data.PadY, Data.sXsubsl, Data.sYsubsl, Data.s1div)    'write frame
-        Data.imin(i0Col) = 1                                        'set initial value
+        Data.imin(ich) = 1                                          'set initial value
         ' GetUpperBound(0) is the last valid row index, so imax is inclusive. Row 0 is never
         ' searched because imin is 1.
-        Data.imax(i0Col) = Data.sngCH1.GetUpperBound(0)             'number of recorded pt. maximum value
-        Dim lcnt As Integer
+        Data.imax(ich) = Data.sngCH1.GetUpperBound(0)               'number of recorded pt. maximum value
+        Dim TargetCh As Integer
         Dim offset As Integer
         Dim dd1 As Single = 0
 
         'Setting i0pt
-        dd1 = Math.Abs(Data.sngCH1(Data.imin(i0Col), loop1))  'find Zero and assign value to dd1
-        ' Finds the sample nearest zero by absolute value in column loop1 over rows imin to
+        dd1 = Math.Abs(Data.sngCH1(Data.imin(ich), icol))  'find Zero and assign value to dd1
+        ' Finds the sample nearest zero by absolute value in column icol over rows imin to
         ' imax. Because the test is <=, a tie goes to the later row. Example: rows 1 to 4 holding
         ' 0.3, -0.1, 0.1, 0.2 give it0 = 3.
-        Data.it0(i0Col) = Data.imin(i0Col)
-        For offset = Data.imin(i0Col) + 1 To Data.imax(i0Col)
+        Data.it0(ich) = Data.imin(ich)
+        For offset = Data.imin(ich) + 1 To Data.imax(ich)
             'find approximating zero
-            If Math.Abs(Data.sngCH1(offset, loop1)) <= dd1 Then
-                dd1 = Math.Abs(Data.sngCH1(offset, loop1))
-                Data.it0(i0Col) = offset
+            If Math.Abs(Data.sngCH1(offset, icol)) <= dd1 Then
+                dd1 = Math.Abs(Data.sngCH1(offset, icol))
+                Data.it0(ich) = offset
             End If
         Next offset
-        Data.i0pt(i0Col) = Data.it0(i0Col)                          'initialize i0pt
+        Data.i0pt(ich) = Data.it0(ich)                              'initialize i0pt
         ' The zero reference keeps the sample's sign, not its absolute value, so -0.1 at the
         ' chosen row gives sd0 = -0.1.
-        Data.sd0(i0Col) = Data.sngCH1(Data.i0pt(i0Col), loop1)      'voltage of zero reference
+        Data.sd0(ich) = Data.sngCH1(Data.i0pt(ich), icol)           'voltage of zero reference
 
-        If optCH1.Checked Then : lcnt = 1 : End If
-        If optCH2.Checked Then : lcnt = 2 : End If
-        If optCH3.Checked Then : lcnt = 3 : End If
-        If optCH4.Checked Then : lcnt = 4 : End If
+        If optCH1.Checked Then : TargetCh = 1 : End If
+        If optCH2.Checked Then : TargetCh = 2 : End If
+        If optCH3.Checked Then : TargetCh = 3 : End If
+        If optCH4.Checked Then : TargetCh = 4 : End If
 
         If (cmbListFile1.SelectedItem <> "") And chkXmove.Checked = True And optCH1.Checked = True Then
             ' The range is set before Value so the new Value falls inside it, since TrackBar
             ' rejects a Value outside Minimum to Maximum. This only happens when channel 1 has
             ' a file, Xmove is on and channel 1 is the option-selected channel, shown or not.
-            trkXMove.Minimum = Data.imin(i0Col)
-            trkXMove.Maximum = Data.imax(i0Col)
-            trkXMove.Value = Data.i0pt(i0Col)
+            trkXMove.Minimum = Data.imin(ich)
+            trkXMove.Maximum = Data.imax(ich)
+            trkXMove.Value = Data.i0pt(ich)
         End If
         'display waveform***********************************************
         If chkCH1.Checked And (cmbListFile1.SelectedItem <> "") Then
-            ' Channel 1's sd0 was just recomputed, but traces use sd0(lcnt), so the new reference
+            ' Channel 1's sd0 was just recomputed, but traces use sd0(TargetCh), so the new reference
             ' only applies when channel 1 is the option-selected one.
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                        Data.VoltDiv(Data.intVdiv(1)), Data.sgl0px, Data.sgl0py(1), _
-                       Data.sd0(lcnt), Data.sngCH1, Data.col(0))
+                       Data.sd0(TargetCh), Data.sngCH1, Data.col(0))
         End If
         If chkCH2.Checked And (cmbListFile2.SelectedItem <> "") Then
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                        Data.VoltDiv(Data.intVdiv(2)), Data.sgl0px, Data.sgl0py(2), _
-                       Data.sd0(lcnt), Data.sngCH2, Data.col(1))
+                       Data.sd0(TargetCh), Data.sngCH2, Data.col(1))
         End If
         If chkCH3.Checked And (cmbListFile3.SelectedItem <> "") Then
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                        Data.VoltDiv(Data.intVdiv(3)), Data.sgl0px, Data.sgl0py(3), _
-                       Data.sd0(lcnt), Data.sngCH3, Data.col(2))
+                       Data.sd0(TargetCh), Data.sngCH3, Data.col(2))
         End If
         If chkCH4.Checked And (cmbListFile4.SelectedItem <> "") Then
             objBMP = WriteFig3(objBMP, Data.PadX, Data.PadY, Data.s1div, Data.TimeDiv(Data.intTdiv), _
                        Data.VoltDiv(Data.intVdiv(4)), Data.sgl0px, Data.sgl0py(4), _
-                       Data.sd0(lcnt), Data.sngCH4, Data.col(3))
+                       Data.sd0(TargetCh), Data.sngCH4, Data.col(3))
         End If
 
         'remove prototype

@@ -7,12 +7,12 @@ Partial Public Class FMOSCL
         ' Moves the option-selected channel's start index forward by 100 samples, wrapping past
         ' imax back toward imin, then redraws. Nothing happens unless chkXmove is checked.
         Dim chnum As Integer
-        Dim d0 As Integer
+        Dim icol As Integer
 
         Dim sng(,) As Single
 
-        Dim NoPage As Integer
-        NoPage = 100
+        Dim pt As Integer
+        pt = 100
 
         If chkXmove.Checked Then
 
@@ -29,7 +29,7 @@ Partial Public Class FMOSCL
             End If
 
 
-            d0 = 1
+            icol = 1
 
             ' CH1
             If optCH1.Checked Then
@@ -74,20 +74,20 @@ Partial Public Class FMOSCL
 
             If chnum <> 0 Then
                 ' X move
-                If imax(chnum) - i0pt(chnum) >= NoPage Then
-                    i0pt(chnum) = i0pt(chnum) + NoPage
+                If imax(chnum) - i0pt(chnum) >= pt Then
+                    i0pt(chnum) = i0pt(chnum) + pt
                 Else
                     ' Needs imax greater than imin, since their difference is the Mod divisor.
-                    i0pt(chnum) = (NoPage - (imax(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imin(chnum)
+                    i0pt(chnum) = (pt - (imax(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imin(chnum)
                 End If
                 ' The new start must lie within the track bar's Minimum..Maximum, or the Value setter
                 ' throws ArgumentOutOfRangeException.
                 trkXMove.Value = i0pt(chnum)
 
-                ' Column d0 = 1 of the sample at the new start. This one value is passed to every
+                ' Column icol = 1 of the sample at the new start. This one value is passed to every
                 ' visible channel's trace and readout, so all traces follow the selected channel's
                 ' position.
-                sd0(chnum) = sng(i0pt(chnum), d0)
+                sd0(chnum) = sng(i0pt(chnum), icol)
             End If
 
             ' Traces are drawn for channels 1 to 4 in order. Only the option-selected channel
@@ -160,12 +160,12 @@ Partial Public Class FMOSCL
         ' The redraw is the same as in the forward step. Nothing happens unless chkXmove is
         ' checked.
         Dim chnum As Integer
-        Dim d0 As Integer
+        Dim icol As Integer
 
         Dim sng(,) As Single
 
-        Dim NoPage As Integer
-        NoPage = -1
+        Dim pt As Integer
+        pt = -1
 
         If chkXmove.Checked Then
 
@@ -179,7 +179,7 @@ Partial Public Class FMOSCL
 
             End If
 
-            d0 = 1
+            icol = 1
 
             ' CH1
             If optCH1.Checked Then
@@ -221,17 +221,17 @@ Partial Public Class FMOSCL
 
             If chnum <> 0 Then
                 ' X move
-                If imin(chnum) - i0pt(chnum) <= NoPage Then
-                    i0pt(chnum) = i0pt(chnum) + NoPage
+                If imin(chnum) - i0pt(chnum) <= pt Then
+                    i0pt(chnum) = i0pt(chnum) + pt
                 Else
                     ' Needs imax greater than imin, since their difference is the Mod divisor.
-                    i0pt(chnum) = (NoPage - (imin(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imax(chnum) + 1
+                    i0pt(chnum) = (pt - (imin(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imax(chnum) + 1
                 End If
                 trkXMove.Value = i0pt(chnum)
 
                 ' The selected channel's sample at the new start drives every visible trace and the
                 ' readout below.
-                sd0(chnum) = sng(i0pt(chnum), d0)
+                sd0(chnum) = sng(i0pt(chnum), icol)
             End If
 
             If chkCH1.Checked And Not cmbListFile1.SelectedItem = "" Then
@@ -299,12 +299,12 @@ Partial Public Class FMOSCL
         ' Moves the selected channel's start index back ten samples with wrap. The redraw is the
         ' same as in the one-sample step. Nothing happens unless chkXmove is checked.
         Dim chnum As Integer
-        Dim d0 As Integer
+        Dim icol As Integer
 
         Dim sng(,) As Single
 
-        Dim NoPage As Integer
-        NoPage = -10
+        Dim pt As Integer
+        pt = -10
         If chkXmove.Checked Then
 
             objBMP = EraseCursor(objBMP, PadX, PadY)
@@ -317,7 +317,7 @@ Partial Public Class FMOSCL
 
             End If
 
-            d0 = 1
+            icol = 1
 
             ' CH1
             If optCH1.Checked Then
@@ -359,16 +359,16 @@ Partial Public Class FMOSCL
 
             If chnum <> 0 Then
                 ' X move
-                If imin(chnum) - i0pt(chnum) <= NoPage Then
-                    i0pt(chnum) = i0pt(chnum) + NoPage
+                If imin(chnum) - i0pt(chnum) <= pt Then
+                    i0pt(chnum) = i0pt(chnum) + pt
                 Else
                     ' Needs imax greater than imin, since their difference is the Mod divisor.
-                    i0pt(chnum) = (NoPage - (imin(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imax(chnum)
+                    i0pt(chnum) = (pt - (imin(chnum) - i0pt(chnum))) Mod (imax(chnum) - imin(chnum)) + imax(chnum)
                 End If
                 ' The wrapped start must also fit the track bar's range, or the Value setter throws.
                 trkXMove.Value = i0pt(chnum)
 
-                sd0(chnum) = sng(i0pt(chnum), d0)
+                sd0(chnum) = sng(i0pt(chnum), icol)
             End If
 
             If chkCH1.Checked And Not cmbListFile1.SelectedItem = "" Then

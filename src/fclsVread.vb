@@ -82,28 +82,28 @@ Public Class fclsVread
                 Dim f2dat(,) As Single
                 f2dat = aryminmax(sdat)   '各データの最大最小を求める
                 '各点の座標を求める
-                Dim intDtemp As Int32    '現在のdata1の位置を表す変数temp
+                Dim TargetCh As Int32
                 ' The time offset sd0 is indexed by the owner's optCH buttons, not by ich. If none
-                ' is checked, intDtemp stays 0 and sd0(0) is used.
+                ' is checked, TargetCh stays 0 and sd0(0) is used.
                 If CType(Owner, FMOSCL).optCH1.Checked = True Then
-                    intDtemp = 1
+                    TargetCh = 1
                 End If
                 If CType(Owner, FMOSCL).optCH2.Checked = True Then
-                    intDtemp = 2
+                    TargetCh = 2
                 End If
                 If CType(Owner, FMOSCL).optCH3.Checked = True Then
-                    intDtemp = 3
+                    TargetCh = 3
                 End If
                 If CType(Owner, FMOSCL).optCH4.Checked = True Then
-                    intDtemp = 4
+                    TargetCh = 4
                 End If
 
                 Dim dattmx, dattmn As Single
                 ' f2dat(j, 1) is the column minimum, so dattmx is the x pixel of the earliest time
                 ' and dattmn that of the latest, both measured from the zero point. Example: time
                 ' 0.004 s, sd0 0, TimeDiv 0.001 s and s1div 50 give 200 px.
-                dattmx = (f2dat(j, 1) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
-                dattmn = (f2dat(j, 2) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+                dattmx = (f2dat(j, 1) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
+                dattmn = (f2dat(j, 2) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
 
                 Dim dattmm, dattmd, dattmp As Single   'x座標
                 '範囲外のデータの際は終了
@@ -158,15 +158,15 @@ Public Class fclsVread
                 ' Times must be ascending, because each index taken is the first sample whose x
                 ' reaches dattmd, dattmm or dattmp.
                 For i = 1 To iLnum
-                    If (((sdat(i, j)) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div) >= dattmd And bolBreak1 = False Then
+                    If (((sdat(i, j)) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div) >= dattmd And bolBreak1 = False Then
                         ispt(ich) = i
                         bolBreak1 = True
                     End If
-                    If (((sdat(i, j)) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div) >= dattmm And bolBreak2 = False Then
+                    If (((sdat(i, j)) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div) >= dattmm And bolBreak2 = False Then
                         iipt(ich) = i
                         bolBreak2 = True
                     End If
-                    If (((sdat(i, j)) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div) >= dattmp And bolBreak3 = False Then
+                    If (((sdat(i, j)) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div) >= dattmp And bolBreak3 = False Then
                         iept(ich) = i
                         bolBreak3 = True
                     End If
@@ -444,22 +444,22 @@ Public Class fclsVread
         Dim s8p(8) As Single
         s8p = eightpoints(objVrBMP, PadX, PadY, s1div, sgl0px, sgl0py(ich))
         Dim sngYdat, sngXdat As Single
-        Dim intDtemp As Int32    '現在のdata1の位置を表す変数temp
+        Dim TargetCh As Int32
         If CType(Owner, FMOSCL).optCH1.Checked = True Then
-            intDtemp = 1
+            TargetCh = 1
         End If
         If CType(Owner, FMOSCL).optCH2.Checked = True Then
-            intDtemp = 2
+            TargetCh = 2
         End If
         If CType(Owner, FMOSCL).optCH3.Checked = True Then
-            intDtemp = 3
+            TargetCh = 3
         End If
         If CType(Owner, FMOSCL).optCH4.Checked = True Then
-            intDtemp = 4
+            TargetCh = 4
         End If
         ' Voltage in pixels from the zero line. Example: 2.5 V at 1 V/div and 50 px/div is 125 px.
         sngYdat = sdat(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-        sngXdat = (sdat(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+        sngXdat = (sdat(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
         ' Drawn on a fresh clone of objOriBMP, so only the current cursor shows.
         objVrBMP = WritePCursor(CType(objOriBMP.Clone, System.Drawing.Bitmap), PadX, PadY, s1div, sgl0px, sgl0py(ich), s8p, sngXdat, sngYdat)
         '---FMOSCLのobjTranFigをこの値読取り用のグラフに変更する---
@@ -486,21 +486,21 @@ Public Class fclsVread
     End Sub
 
     Private Sub optCH1V_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCH1V.CheckedChanged
-        Dim ich, j, intDtemp As Int32
+        Dim ich, j, TargetCh As Int32
         ' Also raised on unchecking; the Checked test keeps only the newly selected button
         ' drawing. Redraws at the channel's saved idpt and sets the trackbar to its bounds.
         If optCH1V.Checked = True And CType(Owner, FMOSCL).chkCH1.Checked = True And CType(Owner, FMOSCL).cmbListFile1.SelectedItem <> "" Then
             If CType(Owner, FMOSCL).optCH1.Checked = True Then
-                intDtemp = 1
+                TargetCh = 1
             End If
             If CType(Owner, FMOSCL).optCH2.Checked = True Then
-                intDtemp = 2
+                TargetCh = 2
             End If
             If CType(Owner, FMOSCL).optCH3.Checked = True Then
-                intDtemp = 3
+                TargetCh = 3
             End If
             If CType(Owner, FMOSCL).optCH4.Checked = True Then
-                intDtemp = 4
+                TargetCh = 4
             End If
             ich = 1
             j = 1
@@ -511,7 +511,7 @@ Public Class fclsVread
             sngYdat = 0
             sngXdat = 0
             sngYdat = sngCH1(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-            sngXdat = (sngCH1(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+            sngXdat = (sngCH1(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
             '読み取りポイントを表示
             Dim objVr As System.Drawing.Bitmap
             objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
@@ -529,19 +529,19 @@ Public Class fclsVread
     End Sub
 
     Private Sub optCH2V_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCH2V.CheckedChanged
-        Dim ich, j, intDtemp As Int32
+        Dim ich, j, TargetCh As Int32
         If optCH2V.Checked = True And CType(Owner, FMOSCL).chkCH2.Checked = True And CType(Owner, FMOSCL).cmbListFile2.SelectedItem <> "" Then
             If CType(Owner, FMOSCL).optCH1.Checked = True Then
-                intDtemp = 1
+                TargetCh = 1
             End If
             If CType(Owner, FMOSCL).optCH2.Checked = True Then
-                intDtemp = 2
+                TargetCh = 2
             End If
             If CType(Owner, FMOSCL).optCH3.Checked = True Then
-                intDtemp = 3
+                TargetCh = 3
             End If
             If CType(Owner, FMOSCL).optCH4.Checked = True Then
-                intDtemp = 4
+                TargetCh = 4
             End If
             ich = 2
             j = 1
@@ -552,7 +552,7 @@ Public Class fclsVread
             sngYdat = 0
             sngXdat = 0
             sngYdat = sngCH2(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-            sngXdat = (sngCH2(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+            sngXdat = (sngCH2(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
             '読み取りポイントを表示
             Dim objVr As System.Drawing.Bitmap
             objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
@@ -570,19 +570,19 @@ Public Class fclsVread
     End Sub
 
     Private Sub optCH3V_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCH3V.CheckedChanged
-        Dim ich, j, intDtemp As Int32
+        Dim ich, j, TargetCh As Int32
         If optCH3V.Checked = True And CType(Owner, FMOSCL).chkCH3.Checked = True And CType(Owner, FMOSCL).cmbListFile3.SelectedItem <> "" Then
             If CType(Owner, FMOSCL).optCH1.Checked = True Then
-                intDtemp = 1
+                TargetCh = 1
             End If
             If CType(Owner, FMOSCL).optCH2.Checked = True Then
-                intDtemp = 2
+                TargetCh = 2
             End If
             If CType(Owner, FMOSCL).optCH3.Checked = True Then
-                intDtemp = 3
+                TargetCh = 3
             End If
             If CType(Owner, FMOSCL).optCH4.Checked = True Then
-                intDtemp = 4
+                TargetCh = 4
             End If
             ich = 3
             j = 1
@@ -593,7 +593,7 @@ Public Class fclsVread
             sngYdat = 0
             sngXdat = 0
             sngYdat = sngCH3(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-            sngXdat = (sngCH3(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+            sngXdat = (sngCH3(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
             '読み取りポイントを表示
             Dim objVr As System.Drawing.Bitmap
             objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
@@ -611,19 +611,19 @@ Public Class fclsVread
     End Sub
 
     Private Sub optCH4V_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCH4V.CheckedChanged
-        Dim ich, j, intDtemp As Int32
+        Dim ich, j, TargetCh As Int32
         If optCH4V.Checked = True And CType(Owner, FMOSCL).chkCH4.Checked = True And CType(Owner, FMOSCL).cmbListFile4.SelectedItem <> "" Then
             If CType(Owner, FMOSCL).optCH1.Checked = True Then
-                intDtemp = 1
+                TargetCh = 1
             End If
             If CType(Owner, FMOSCL).optCH2.Checked = True Then
-                intDtemp = 2
+                TargetCh = 2
             End If
             If CType(Owner, FMOSCL).optCH3.Checked = True Then
-                intDtemp = 3
+                TargetCh = 3
             End If
             If CType(Owner, FMOSCL).optCH4.Checked = True Then
-                intDtemp = 4
+                TargetCh = 4
             End If
             ich = 4
             j = 1
@@ -634,7 +634,7 @@ Public Class fclsVread
             sngYdat = 0
             sngXdat = 0
             sngYdat = sngCH4(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-            sngXdat = (sngCH4(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+            sngXdat = (sngCH4(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
             '読み取りポイントを表示
             Dim objVr As System.Drawing.Bitmap
             objVr = New System.Drawing.Bitmap(picVread.Width, picVread.Height)
@@ -700,21 +700,21 @@ Public Class fclsVread
         s8p = eightpoints(objVrBMP, PadX, PadY, s1div, sgl0px, sgl0py(ich))
         'y座標
         Dim sngXdat, sngYdat As Single
-        Dim intDtemp As Int32    '現在のdata1の位置を表す変数temp
+        Dim TargetCh As Int32
         If CType(Owner, FMOSCL).optCH1.Checked = True Then
-            intDtemp = 1
+            TargetCh = 1
         End If
         If CType(Owner, FMOSCL).optCH2.Checked = True Then
-            intDtemp = 2
+            TargetCh = 2
         End If
         If CType(Owner, FMOSCL).optCH3.Checked = True Then
-            intDtemp = 3
+            TargetCh = 3
         End If
         If CType(Owner, FMOSCL).optCH4.Checked = True Then
-            intDtemp = 4
+            TargetCh = 4
         End If
         sngYdat = sdat(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-        sngXdat = (sdat(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+        sngXdat = (sdat(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
         objVrBMP = WritePCursor(CType(objOriBMP.Clone, System.Drawing.Bitmap), PadX, PadY, s1div, sgl0px, sgl0py(ich), s8p, sngXdat, sngYdat)
         '---FMOSCLのobjTranFigをこの値読取り用のグラフに変更する---
         If Not FMOSCL Is Nothing Then
@@ -776,21 +776,21 @@ Public Class fclsVread
         s8p = eightpoints(objVrBMP, PadX, PadY, s1div, sgl0px, sgl0py(ich))
         'y座標
         Dim sngXdat, sngYdat As Single
-        Dim intDtemp As Int32    '現在のdata1の位置を表す変数temp
+        Dim TargetCh As Int32
         If CType(Owner, FMOSCL).optCH1.Checked = True Then
-            intDtemp = 1
+            TargetCh = 1
         End If
         If CType(Owner, FMOSCL).optCH2.Checked = True Then
-            intDtemp = 2
+            TargetCh = 2
         End If
         If CType(Owner, FMOSCL).optCH3.Checked = True Then
-            intDtemp = 3
+            TargetCh = 3
         End If
         If CType(Owner, FMOSCL).optCH4.Checked = True Then
-            intDtemp = 4
+            TargetCh = 4
         End If
         sngYdat = sdat(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-        sngXdat = (sdat(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+        sngXdat = (sdat(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
         objVrBMP = WritePCursor(CType(objOriBMP.Clone, System.Drawing.Bitmap), PadX, PadY, s1div, sgl0px, sgl0py(ich), s8p, sngXdat, sngYdat)
         '---FMOSCLのobjTranFigをこの値読取り用のグラフに変更する---
         If Not FMOSCL Is Nothing Then
@@ -850,21 +850,21 @@ Public Class fclsVread
         s8p = eightpoints(objVrBMP, PadX, PadY, s1div, sgl0px, sgl0py(ich))
         'y座標
         Dim sngXdat, sngYdat As Single
-        Dim intDtemp As Int32    '現在のdata1の位置を表す変数temp
+        Dim TargetCh As Int32
         If CType(Owner, FMOSCL).optCH1.Checked = True Then
-            intDtemp = 1
+            TargetCh = 1
         End If
         If CType(Owner, FMOSCL).optCH2.Checked = True Then
-            intDtemp = 2
+            TargetCh = 2
         End If
         If CType(Owner, FMOSCL).optCH3.Checked = True Then
-            intDtemp = 3
+            TargetCh = 3
         End If
         If CType(Owner, FMOSCL).optCH4.Checked = True Then
-            intDtemp = 4
+            TargetCh = 4
         End If
         sngYdat = sdat(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-        sngXdat = (sdat(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+        sngXdat = (sdat(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
         objVrBMP = WritePCursor(CType(objOriBMP.Clone, System.Drawing.Bitmap), PadX, PadY, s1div, sgl0px, sgl0py(ich), s8p, sngXdat, sngYdat)
         '---FMOSCLのobjTranFigをこの値読取り用のグラフに変更する---
         If Not FMOSCL Is Nothing Then
@@ -927,21 +927,21 @@ Public Class fclsVread
         s8p = eightpoints(objVrBMP, PadX, PadY, s1div, sgl0px, sgl0py(ich))
         'y座標
         Dim sngXdat, sngYdat As Single
-        Dim intDtemp As Int32    '現在のdata1の位置を表す変数temp
+        Dim TargetCh As Int32
         If CType(Owner, FMOSCL).optCH1.Checked = True Then
-            intDtemp = 1
+            TargetCh = 1
         End If
         If CType(Owner, FMOSCL).optCH2.Checked = True Then
-            intDtemp = 2
+            TargetCh = 2
         End If
         If CType(Owner, FMOSCL).optCH3.Checked = True Then
-            intDtemp = 3
+            TargetCh = 3
         End If
         If CType(Owner, FMOSCL).optCH4.Checked = True Then
-            intDtemp = 4
+            TargetCh = 4
         End If
         sngYdat = sdat(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-        sngXdat = (sdat(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+        sngXdat = (sdat(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
         objVrBMP = WritePCursor(CType(objOriBMP.Clone, System.Drawing.Bitmap), PadX, PadY, s1div, sgl0px, sgl0py(ich), s8p, sngXdat, sngYdat)
         '---FMOSCLのobjTranFigをこの値読取り用のグラフに変更する---
         If Not FMOSCL Is Nothing Then
@@ -1002,21 +1002,21 @@ Public Class fclsVread
         s8p = eightpoints(objVrBMP, PadX, PadY, s1div, sgl0px, sgl0py(ich))
         'y座標
         Dim sngXdat, sngYdat As Single
-        Dim intDtemp As Int32    '現在のdata1の位置を表す変数temp
+        Dim TargetCh As Int32
         If CType(Owner, FMOSCL).optCH1.Checked = True Then
-            intDtemp = 1
+            TargetCh = 1
         End If
         If CType(Owner, FMOSCL).optCH2.Checked = True Then
-            intDtemp = 2
+            TargetCh = 2
         End If
         If CType(Owner, FMOSCL).optCH3.Checked = True Then
-            intDtemp = 3
+            TargetCh = 3
         End If
         If CType(Owner, FMOSCL).optCH4.Checked = True Then
-            intDtemp = 4
+            TargetCh = 4
         End If
         sngYdat = sdat(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-        sngXdat = (sdat(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+        sngXdat = (sdat(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
         objVrBMP = WritePCursor(CType(objOriBMP.Clone, System.Drawing.Bitmap), PadX, PadY, s1div, sgl0px, sgl0py(ich), s8p, sngXdat, sngYdat)
         '---FMOSCLのobjTranFigをこの値読取り用のグラフに変更する---
         If Not FMOSCL Is Nothing Then
@@ -1077,21 +1077,21 @@ Public Class fclsVread
         s8p = eightpoints(objVrBMP, PadX, PadY, s1div, sgl0px, sgl0py(ich))
         'y座標
         Dim sngXdat, sngYdat As Single
-        Dim intDtemp As Int32    '現在のdata1の位置を表す変数temp
+        Dim TargetCh As Int32
         If CType(Owner, FMOSCL).optCH1.Checked = True Then
-            intDtemp = 1
+            TargetCh = 1
         End If
         If CType(Owner, FMOSCL).optCH2.Checked = True Then
-            intDtemp = 2
+            TargetCh = 2
         End If
         If CType(Owner, FMOSCL).optCH3.Checked = True Then
-            intDtemp = 3
+            TargetCh = 3
         End If
         If CType(Owner, FMOSCL).optCH4.Checked = True Then
-            intDtemp = 4
+            TargetCh = 4
         End If
         sngYdat = sdat(idpt(ich), j + 1) / VoltDiv(intVdiv(ich)) * s1div
-        sngXdat = (sdat(idpt(ich), j) - sd0(intDtemp)) / TimeDiv(intTdiv) * s1div
+        sngXdat = (sdat(idpt(ich), j) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
         objVrBMP = WritePCursor(CType(objOriBMP.Clone, System.Drawing.Bitmap), PadX, PadY, s1div, sgl0px, sgl0py(ich), s8p, sngXdat, sngYdat)
         '---FMOSCLのobjTranFigをこの値読取り用のグラフに変更する---
         If Not FMOSCL Is Nothing Then
