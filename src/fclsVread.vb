@@ -98,16 +98,16 @@ Public Class fclsVread
                     TargetCh = 4
                 End If
 
-                Dim dattmx, dattmn As Single
-                ' f2dat(j, 1) is the column minimum, so dattmx is the x pixel of the earliest time
-                ' and dattmn that of the latest, both measured from the zero point. Example: time
+                Dim dattmn, dattmx As Single
+                ' f2dat(j, 1) is the column minimum, so dattmn is the x pixel of the earliest time
+                ' and dattmx that of the latest, both measured from the zero point. Example: time
                 ' 0.004 s, sd0 0, TimeDiv 0.001 s and s1div 50 give 200 px.
-                dattmx = (f2dat(j, 1) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
-                dattmn = (f2dat(j, 2) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
+                dattmn = (f2dat(j, 1) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
+                dattmx = (f2dat(j, 2) - sd0(TargetCh)) / TimeDiv(intTdiv) * s1div
 
                 Dim dattmm, dattmd, dattmp As Single   'x座標
                 '範囲外のデータの際は終了
-                If dattmn < s8p(3) Or dattmx > s8p(4) Then
+                If dattmx < s8p(3) Or dattmn > s8p(4) Then
                     MsgBox("0点またはスケールを変更してください", MsgBoxStyle.Exclamation)
                     Close()
                     Exit Sub
@@ -116,33 +116,33 @@ Public Class fclsVread
                     ' dattmd becomes the later of the earliest sample and the left edge, and
                     ' dattmp the earlier of the latest sample and the right edge. The frame centre
                     ' s8p(7) only splits the cases.
-                    If dattmn >= s8p(3) And dattmn <= s8p(7) Then  '上下端が枠内
-                        If dattmx >= s8p(3) Then
-                            dattmd = dattmx
-                            dattmp = dattmn
+                    If dattmx >= s8p(3) And dattmx <= s8p(7) Then  '上下端が枠内
+                        If dattmn >= s8p(3) Then
+                            dattmd = dattmn
+                            dattmp = dattmx
                         Else
                             dattmd = s8p(3)
-                            dattmp = dattmn
+                            dattmp = dattmx
                         End If
                     End If
-                    If dattmx < s8p(7) And dattmn > s8p(7) Then  '上端が枠外
-                        If dattmx >= s8p(3) Then
-                            dattmd = dattmx
+                    If dattmn < s8p(7) And dattmx > s8p(7) Then  '上端が枠外
+                        If dattmn >= s8p(3) Then
+                            dattmd = dattmn
                         Else
                             dattmd = s8p(3)
                         End If
-                        If dattmn <= s8p(4) Then
-                            dattmp = dattmn
+                        If dattmx <= s8p(4) Then
+                            dattmp = dattmx
                         Else
                             dattmp = s8p(4)
                         End If
                     End If
-                    If dattmx >= s8p(7) Then                    'すべて枠外
-                        If dattmn <= s8p(4) Then
-                            dattmd = dattmx
-                            dattmp = dattmn
+                    If dattmn >= s8p(7) Then                    'すべて枠外
+                        If dattmx <= s8p(4) Then
+                            dattmd = dattmn
+                            dattmp = dattmx
                         Else
-                            dattmd = dattmx
+                            dattmd = dattmn
                             dattmp = s8p(4)
                         End If
                     End If
